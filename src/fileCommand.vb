@@ -413,7 +413,7 @@ Module fileCommand
                                     tmpEpisode.lastUpdated = ""
                                 End If
                             End If
-                            If IsNothing(node.<overview>) Then
+                            If IsNothing(node.<overview>.Value) Then
                                 If node.<Overview>.Value <> "" Then
                                     tmpEpisode.overview = node.<Overview>.Value.ToString
                                 Else
@@ -741,7 +741,11 @@ Module fileCommand
         End Try
 
     End Sub
+    ''' <summary>
+    ''' True when data\SO2017.cfg exists and holds the 26 lines the program reads.
+    ''' </summary>
     Public Function checkConfigFile() As Boolean
-
+        Dim configPath As String = Application.StartupPath & "\data\SO2017.cfg"
+        Return File.Exists(configPath) AndAlso File.ReadAllLines(configPath).Length >= 26
     End Function
 End Module

@@ -17,7 +17,7 @@ Public Class formOptions
         ' "<startup>\data\themes\dark" becomes "dark".
         Dim startLenght As Byte = (Application.StartupPath + "\data\themes\").ToString.Length
         Dim themeFolders As String() = System.IO.Directory.GetDirectories(Application.StartupPath + "\data\themes\")
-        For Each theme In themeFolders
+        For Each theme As String In themeFolders
             cb_theme.Items.Add(theme.Substring(startLenght))
         Next
         'add the currect theme as selected item

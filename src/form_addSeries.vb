@@ -24,7 +24,7 @@ Public Class form_addSeries
         rtb_overview.Text = ""
 
         'Add the error image
-        Dim errorImg As New FileStream(Application.StartupPath + "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
+        Dim errorImg As New FileStream(Application.StartupPath + "\data\themes\Error.jpg", FileMode.Open, FileAccess.Read)
         ' FileMode.Open throws when data\themes\error.jpg is absent, so loading needs that file.
         pb_banner.Image = Image.FromStream(errorImg)
         errorImg.Close()
@@ -81,7 +81,7 @@ Public Class form_addSeries
                     pb_banner.ImageLocation = "http://thetvdb.com/banners/" + s.banner
                 Else
                     'If not load the default load image
-                    Dim errorImg As New FileStream(Application.StartupPath + "\data\themes\error.jpg", FileMode.Open, FileAccess.Read)
+                    Dim errorImg As New FileStream(Application.StartupPath + "\data\themes\Error.jpg", FileMode.Open, FileAccess.Read)
                     pb_banner.Image = Image.FromStream(errorImg)
                     errorImg.Close()
                 End If
