@@ -35,14 +35,14 @@ Partial Class formMain
         Me.lbl_wait = New System.Windows.Forms.Label()
         Me.prg_wait = New System.Windows.Forms.ProgressBar()
         Me.flp_showHide = New System.Windows.Forms.FlowLayoutPanel()
-        Me.flp_filters = New System.Windows.Forms.FlowLayoutPanel()
+        Me.flp_filters = New ZeroHeightFlowLayoutPanel()
         Me.bt_allSeries = New Bunifu.Framework.UI.BunifuFlatButton()
         Me.bt_archive = New Bunifu.Framework.UI.BunifuFlatButton()
         Me.bt_toSee = New Bunifu.Framework.UI.BunifuFlatButton()
         Me.bt_filter = New Bunifu.Framework.UI.BunifuFlatButton()
-        Me.flp_seasons = New System.Windows.Forms.FlowLayoutPanel()
-        Me.flp_seriesList = New System.Windows.Forms.FlowLayoutPanel()
-        Me.flp_episodesList = New System.Windows.Forms.FlowLayoutPanel()
+        Me.flp_seasons = New ZeroHeightFlowLayoutPanel()
+        Me.flp_seriesList = New ZeroHeightFlowLayoutPanel()
+        Me.flp_episodesList = New ZeroHeightFlowLayoutPanel()
         Me.flp_rightSide = New System.Windows.Forms.FlowLayoutPanel()
         Me.flp_backMostRightside = New System.Windows.Forms.FlowLayoutPanel()
         Me.tab_main = New System.Windows.Forms.TabControl()
@@ -455,14 +455,14 @@ Partial Class formMain
     Friend WithEvents lbl_wait As System.Windows.Forms.Label
     Friend WithEvents prg_wait As System.Windows.Forms.ProgressBar
     Friend WithEvents flp_showHide As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents flp_filters As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents flp_filters As ZeroHeightFlowLayoutPanel
     Friend WithEvents bt_allSeries As Bunifu.Framework.UI.BunifuFlatButton
     Friend WithEvents bt_archive As Bunifu.Framework.UI.BunifuFlatButton
     Friend WithEvents bt_toSee As Bunifu.Framework.UI.BunifuFlatButton
     Friend WithEvents bt_filter As Bunifu.Framework.UI.BunifuFlatButton
-    Friend WithEvents flp_seasons As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents flp_seriesList As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents flp_episodesList As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents flp_seasons As ZeroHeightFlowLayoutPanel
+    Friend WithEvents flp_seriesList As ZeroHeightFlowLayoutPanel
+    Friend WithEvents flp_episodesList As ZeroHeightFlowLayoutPanel
     Friend WithEvents flp_rightSide As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents flp_backMostRightside As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents tab_main As System.Windows.Forms.TabControl

@@ -413,13 +413,13 @@ Module visuals
         ' Banner paths may use "/" separators. They are turned into "\" under data\series\<id>\,
         ' so "a/b.jpg" becomes data\series\<id>\a\b.jpg.
         If File.Exists(Application.StartupPath & "\data\series\" & serie.id & "\" & IIf(serie.banner.Contains("/"), serie.banner.Replace("/", "\"), serie.banner)) Then
-            ' Image.FromFile keeps the file open until the image is disposed, unlike the closed
-            ' FileStream reads used for the list banners.
-            formMain.flp_seasons.BackgroundImage = Image.FromFile(Application.StartupPath & "\data\series\" & serie.id & "\" & IIf(serie.banner.Contains("/"), serie.banner.Replace("/", "\"), serie.banner))
+            ' The stream stays open with the image, unlike the closed FileStream reads used for the
+            ' list banners.
+            formMain.flp_seasons.BackgroundImage = Image.FromStream(New System.IO.FileStream(Application.StartupPath & "\data\series\" & serie.id & "\" & IIf(serie.banner.Contains("/"), serie.banner.Replace("/", "\"), serie.banner), System.IO.FileMode.Open, System.IO.FileAccess.Read))
             formMain.flp_seasons.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Else
-            ' Error.jpg must exist; otherwise Image.FromFile throws FileNotFoundException.
-            formMain.flp_seasons.BackgroundImage = Image.FromFile(Application.StartupPath & "\data\themes\Error.jpg")
+            ' Error.jpg must exist; otherwise the FileStream throws FileNotFoundException.
+            formMain.flp_seasons.BackgroundImage = Image.FromStream(New System.IO.FileStream(Application.StartupPath & "\data\themes\Error.jpg", System.IO.FileMode.Open, System.IO.FileAccess.Read))
             formMain.flp_seasons.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         End If
 

@@ -1,25 +1,33 @@
 ''' <summary>
-''' Shows the main window on a UI thread of its own, as the program's start does, and waits for
-''' its background workers, whose completions run on that thread.
+''' Shows the main window on one UI thread, kept for the whole run as the program keeps its own, and
+''' waits for its background workers, whose completions run on that thread.
 ''' </summary>
 Public Module Ui
     Public Window As formMain
+    Private pump As Control
 
     ''' <summary>
     ''' Closes the window of an earlier test and shows a new one; its Load runs as at start.
     ''' </summary>
     Public Sub Open()
         CloseWindow()
-        Dim ready As New ManualResetEvent(False)
-        Dim uiThread As New Thread(Sub()
-                                       Window = My.MyProject.Forms.formMain
-                                       AddHandler Window.Shown, Sub() ready.Set()
-                                       Application.Run(Window)
-                                   End Sub)
-        uiThread.SetApartmentState(ApartmentState.STA)
-        uiThread.IsBackground = True
-        uiThread.Start()
-        ready.WaitOne()
+        If pump Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim uiThread As New Thread(Sub()
+                                           pump = New Control()
+                                           pump.CreateControl()
+                                           ready.Set()
+                                           Application.Run()
+                                       End Sub)
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.IsBackground = True
+            uiThread.Start()
+            ready.WaitOne()
+        End If
+        pump.Invoke(Sub()
+                        Window = My.MyProject.Forms.formMain
+                        Window.Show()
+                    End Sub)
         Idle()
     End Sub
 
@@ -42,6 +50,20 @@ Public Module Ui
         Loop While CBool(Window.Invoke(Function() bWorker_drawSeriesList.IsBusy OrElse bWorker_drawEpisodesList.IsBusy OrElse bWorker_addSerie.IsBusy OrElse bWorker_updateDatabase.IsBusy))
         Window.Invoke(Sub() Application.DoEvents())
     End Sub
+
+    ''' <summary>
+    ''' Clicks the control as a user does: its Click event is raised on the window's thread.
+    ''' </summary>
+    Public Sub Click(c As Control)
+        Run(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>
+    ''' The first control of that name inside the parent, at any depth.
+    ''' </summary>
+    Public Function Find(parent As Control, name As String) As Control
+        Return parent.Controls.Find(name, True).First()
+    End Function
 
     ''' <summary>
     ''' The series rows of the list, top to bottom, as their ids.
