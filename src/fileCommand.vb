@@ -724,7 +724,7 @@ Module fileCommand
                 End While
             End Using
         Catch ex As Exception
-            visuals.showError(ex.ToString, 3)
+            visuals.showError("3", ex)
         End Try
         Return ""
     End Function
@@ -737,7 +737,7 @@ Module fileCommand
             fileData(line - 1) = str
             File.WriteAllLines(path, fileData)
         Catch ex As Exception
-            visuals.showError(ex.ToString, 2)
+            visuals.showError("2", ex)
         End Try
 
     End Sub

@@ -235,7 +235,7 @@ Public Class formColorPicker
 
         If cpicker.ShowDialog = Windows.Forms.DialogResult.OK Then
             sender.forecolor = cpicker.Color
-            writeLineTextFile(fileConfig, 24, cpicker.Color.ToArgb.ToString)
+            writeLineTextFile(fileConfig, 23, cpicker.Color.ToArgb.ToString)
         End If
     End Sub
 
@@ -244,7 +244,7 @@ Public Class formColorPicker
 
         If cpicker.ShowDialog = Windows.Forms.DialogResult.OK Then
             sender.forecolor = cpicker.Color
-            writeLineTextFile(fileConfig, 23, cpicker.Color.ToArgb.ToString)
+            writeLineTextFile(fileConfig, 24, cpicker.Color.ToArgb.ToString)
         End If
     End Sub
 

@@ -14,9 +14,54 @@ Public Class formMain
         drawTopMenu()
         drawFiltersPanel()
         loadSeriesArray()
+        redrawSeriesList()
+    End Sub
+
+    ''' <summary>
+    ''' Draws the series list again through its worker, with the wait panel shown meanwhile.
+    ''' </summary>
+    Private Sub redrawSeriesList()
         panel_wait.Show()
         flp_showHide.Visible = False
+        flp_rightSide.Hide()
         bWorker_drawSeriesList.RunWorkerAsync()
+    End Sub
+
+    Private Sub button_removeSerie_Click(sender As Object, e As EventArgs) Handles button_removeSerie.Click
+        ' With no series selected nothing is deleted.
+        If selectedSerieId = "" Then Exit Sub
+        My.Computer.FileSystem.DeleteDirectory(Application.StartupPath & "\data\series\" & selectedSerieId, FileIO.DeleteDirectoryOption.DeleteAllContents)
+        selectedSerieId = ""
+        loadSeriesArray()
+        redrawSeriesList()
+    End Sub
+
+    Private Sub filterButtons_Click(sender As Object, e As EventArgs) Handles bt_allSeries.Click, bt_archive.Click, bt_toSee.Click
+        sortType = If(sender Is bt_allSeries, "all", If(sender Is bt_archive, "archive", "toSee"))
+        redrawSeriesList()
+    End Sub
+
+    Private Sub bt_filter_Click(sender As Object, e As EventArgs) Handles bt_filter.Click
+        sortText = flp_filters.Controls("rtb_filter").Text
+        redrawSeriesList()
+    End Sub
+
+    Private Sub button_onTop_Click(sender As Object, e As EventArgs) Handles button_onTop.Click
+        Me.TopMost = Not Me.TopMost
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the right side with loadTheme's widths, and keeps the choice in config line 25.
+    ''' </summary>
+    Private Sub button_expandRightSide_Click(sender As Object, e As EventArgs) Handles button_expandRightSide.Click
+        expanded = If(expanded = "true", "false", "true")
+        flp_rightSide.Visible = (expanded = "true")
+        Me.Width = If(expanded = "true", 927, 574)
+        writeLineTextFile(fileConfig, 25, expanded)
+    End Sub
+
+    Private Sub button_Options_Click(sender As Object, e As EventArgs) Handles button_Options.Click
+        formOptions.ShowDialog()
     End Sub
 End Class
 

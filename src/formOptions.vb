@@ -14,11 +14,11 @@ Public Class formOptions
         'look for all themes available in config folder and add them to combo box
         cb_theme.Items.Clear()
         ' Length of the themes path prefix, so Substring keeps only the folder name:
-        ' "<startup>\data\themes\dark" becomes "dark".
+        ' "<startup>\data\themes\dark" becomes "dark" (Mono gives "/dark", so the "/" is trimmed).
         Dim startLenght As Byte = (Application.StartupPath + "\data\themes\").ToString.Length
         Dim themeFolders As String() = System.IO.Directory.GetDirectories(Application.StartupPath + "\data\themes\")
         For Each theme As String In themeFolders
-            cb_theme.Items.Add(theme.Substring(startLenght))
+            cb_theme.Items.Add(theme.Substring(startLenght).TrimStart("/"c))
         Next
         'add the currect theme as selected item
         cb_theme.SelectedItem = readLineTextFile(fileConfig, 7)

@@ -165,6 +165,7 @@ Module visuals
         panel_serieBtActiveColor = Color.FromArgb(CInt(fileCommand.readLineTextFile(fileConfig, 18)))
         panel_serieBtOnHoverColor = Color.FromArgb(CInt(fileCommand.readLineTextFile(fileConfig, 19)))
         panel_serieBtOnHoverTextColor = Color.FromArgb(CInt(fileCommand.readLineTextFile(fileConfig, 20)))
+        flpListNormalColor = Color.FromArgb(CInt(fileCommand.readLineTextFile(fileConfig, 13)))
         formMain.flp_seriesList.BackColor = flpListNormalColor
         formMain.flp_episodesList.BackColor = flpListNormalColor
 
@@ -388,6 +389,7 @@ Module visuals
             rtb.Name = "rtb_filter"
             rtb.Width = 115
             rtb.Height = 44
+            If Not .Controls.ContainsKey("rtb_filter") Then .Controls.Add(rtb)
 
             If themeError = True Then
 

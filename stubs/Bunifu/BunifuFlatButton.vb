@@ -78,7 +78,7 @@ Namespace Bunifu.Framework.UI
                 e.Graphics.DrawImage(Iconimage, IconMarginLeft, (Height - side) \ 2, side, side)
                 textLeft += side + IconMarginRight
             End If
-            Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis
+            Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak Or TextFormatFlags.EndEllipsis
             If TextAlign = ContentAlignment.MiddleCenter OrElse TextAlign = ContentAlignment.TopCenter OrElse TextAlign = ContentAlignment.BottomCenter Then flags = flags Or TextFormatFlags.HorizontalCenter
             TextRenderer.DrawText(e.Graphics, Text, TextFont, New Rectangle(textLeft + 2, 0, Width - textLeft - 2, Height), If(hovering, OnHoverTextColor, Textcolor), flags)
         End Sub

@@ -13,14 +13,10 @@ End Class
 Public Class ConfigTests
     <Fact>
     Public Sub CheckConfigFileWantsAll26Lines()
-        Dim cfg As String = Path.Combine(DataDir, "SO2017.cfg")
-        Dim good As String() = File.ReadAllLines(cfg)
         Assert.True(checkConfigFile())
-        Try
-            File.WriteAllLines(cfg, good.Take(25))
-            Assert.False(checkConfigFile())
-        Finally
-            File.WriteAllLines(cfg, good)
-        End Try
+        KeepingConfig(Sub()
+                          File.WriteAllLines(ConfigPath, File.ReadAllLines(ConfigPath).Take(25))
+                          Assert.False(checkConfigFile())
+                      End Sub)
     End Sub
 End Class

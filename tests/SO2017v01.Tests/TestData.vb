@@ -4,6 +4,23 @@
 Public Module TestData
     Public ReadOnly DataDir As String = Path.Combine(Application.StartupPath, "data")
     Public ReadOnly SeriesDir As String = Path.Combine(DataDir, "series")
+    Public ReadOnly ConfigPath As String = Path.Combine(DataDir, "SO2017.cfg")
+
+    ''' <summary>
+    ''' Runs the test body and puts the config file back as it was.
+    ''' </summary>
+    Public Sub KeepingConfig(body As Action)
+        Dim saved As String() = File.ReadAllLines(ConfigPath)
+        Try
+            body()
+        Finally
+            File.WriteAllLines(ConfigPath, saved)
+        End Try
+    End Sub
+
+    Public Function ConfigLine(line As Integer) As String
+        Return File.ReadAllLines(ConfigPath)(line - 1)
+    End Function
 
     ''' <summary>
     ''' Empties data\series, writes the series and loads them as the program does.

@@ -11,6 +11,8 @@ Public Module Ui
     ''' </summary>
     Public Sub Open()
         CloseWindow()
+        ' As in a new process, no series is selected.
+        selectedSerieId = ""
         If pump Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim uiThread As New Thread(Sub()
@@ -56,6 +58,27 @@ Public Module Ui
     ''' </summary>
     Public Sub Click(c As Control)
         Run(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a control whose handler shows a modal dialog, hands that dialog to the check and
+    ''' closes it with OK, as a user would.
+    ''' </summary>
+    Public Sub ClickClosing(c As Control, Optional check As Action(Of Form) = Nothing)
+        Dim closer As New Thread(Sub()
+                                     Dim dialog As Form = Nothing
+                                     Do While dialog Is Nothing
+                                         Thread.Sleep(50)
+                                         dialog = CType(Window.Invoke(Function() Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)), Form)
+                                     Loop
+                                     dialog.Invoke(Sub()
+                                                       If check IsNot Nothing Then check(dialog)
+                                                       dialog.DialogResult = DialogResult.OK
+                                                   End Sub)
+                                 End Sub)
+        closer.Start()
+        Click(c)
+        closer.Join()
     End Sub
 
     ''' <summary>
