@@ -57,7 +57,14 @@ Public Module Ui
     ''' Clicks the control as a user does: its Click event is raised on the window's thread.
     ''' </summary>
     Public Sub Click(c As Control)
-        Run(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
+        Raise(c, "OnClick")
+    End Sub
+
+    ''' <summary>
+    ''' Raises one of the control's events, such as OnLeave, on the window's thread.
+    ''' </summary>
+    Public Sub Raise(c As Control, onEvent As String)
+        Run(Sub() GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
     End Sub
 
     ''' <summary>
@@ -73,7 +80,8 @@ Public Module Ui
                                      Loop
                                      dialog.Invoke(Sub()
                                                        If check IsNot Nothing Then check(dialog)
-                                                       dialog.DialogResult = DialogResult.OK
+                                                       ' The check may have closed it with the dialog's own button.
+                                                       If dialog.Visible Then dialog.DialogResult = DialogResult.OK
                                                    End Sub)
                                  End Sub)
         closer.Start()
