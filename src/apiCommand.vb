@@ -7,6 +7,13 @@ Public Module apiCommand
 
 #Region "API TOKEN"
     ''' <summary>
+    ''' The API and banner addresses, read once from the environment variables TVDB_API_URL and
+    ''' TVDB_BANNER_URL; without them, the online database's own.
+    ''' </summary>
+    Public ReadOnly apiUrl As String = If(Environment.GetEnvironmentVariable("TVDB_API_URL"), "https://api.thetvdb.com")
+    Public ReadOnly bannerUrl As String = If(Environment.GetEnvironmentVariable("TVDB_BANNER_URL"), "http://thetvdb.com/banners/")
+
+    ''' <summary>
     ''' Holds the bearer token for every request. An empty string means no token yet, and each fetch
     ''' tries getToken once before giving up.
     ''' </summary>
@@ -26,7 +33,7 @@ Public Module apiCommand
         Try
             wClient.Headers("content-type") = "application/json"
             stringContent = System.Text.Encoding.Default.GetBytes(JsonConvert.SerializeObject(tokenArray, Formatting.Indented))
-            returnStr = wClient.UploadData("https://api.thetvdb.com/login", "post", stringContent)
+            returnStr = wClient.UploadData(apiUrl & "/login", "post", stringContent)
             Dim tempString As String = System.Text.Encoding.Default.GetString(returnStr)
             wClient.Dispose()
             Dim jsonList As JObject = JObject.Parse(tempString)
@@ -46,7 +53,7 @@ Public Module apiCommand
     ''' Asks for a new token using the current one. Any failure returns "" and shows no message.
     ''' </summary>
     Public Function refreshToken() As String
-        Dim strUrl As String = "https://api.thetvdb.com/refresh_token"
+        Dim strUrl As String = apiUrl & "/refresh_token"
         Dim strAuth As String = "Bearer " & apiToken
 
         Dim wClient As New Net.WebClient
@@ -89,7 +96,7 @@ Public Module apiCommand
                     flagDownLoadSeries = False
                 Else
 
-                    Dim strUrl As String = "https://api.thetvdb.com/series/" & seriesId & "/episodes?page=" & tempPage.ToString
+                    Dim strUrl As String = apiUrl & "/series/" & seriesId & "/episodes?page=" & tempPage.ToString
                     Dim strAuth As String = "Bearer " & apiToken
                     Dim wClient As New Net.WebClient
 
@@ -242,7 +249,7 @@ Public Module apiCommand
             Return episode
         End If
 
-        Dim strUrl As String = "https://api.thetvdb.com/episodes/" & episode.id
+        Dim strUrl As String = apiUrl & "/episodes/" & episode.id
         Dim strAuth As String = "Bearer " & apiToken
         Dim wClient As New Net.WebClient
 
@@ -270,7 +277,7 @@ Public Module apiCommand
                     ' x,y.
                     tempDirectors = tempDirectors.Replace("[", "").Replace("]", "")
                     tempDirectors = tempDirectors.Replace("""", "")
-                    tempDirectors = tempDirectors.Replace(" ", "").Replace(vbCrLf, "").Trim
+                    tempDirectors = tempDirectors.Replace(" ", "").Replace(Environment.NewLine, "").Trim
                     .directors = tempDirectors
                 End If
 
@@ -291,7 +298,7 @@ Public Module apiCommand
                 Else
                     tempGStars = tempGStars.Replace("[", "").Replace("]", "")
                     tempGStars = tempGStars.Replace("""", "")
-                    tempGStars = tempGStars.Replace(" ", "").Replace(vbCrLf, "").Trim
+                    tempGStars = tempGStars.Replace(" ", "").Replace(Environment.NewLine, "").Trim
                     .guestStars = tempGStars
                 End If
 
@@ -342,7 +349,7 @@ Public Module apiCommand
                 Else
                     tempWriters = tempWriters.Replace("[", "").Replace("]", "")
                     tempWriters = tempWriters.Replace("""", "")
-                    tempWriters = tempWriters.Replace(" ", "").Replace(vbCrLf, "").Trim
+                    tempWriters = tempWriters.Replace(" ", "").Replace(Environment.NewLine, "").Trim
                     .writers = tempWriters
                 End If
 
@@ -374,7 +381,7 @@ Public Module apiCommand
             Return tempSerie
         End If
 
-        Dim strUrl As String = "https://api.thetvdb.com/series/" & seriesId
+        Dim strUrl As String = apiUrl & "/series/" & seriesId
         Dim strAuth As String = "Bearer " & apiToken
         Dim wClient As New Net.WebClient
 
@@ -469,7 +476,7 @@ Public Module apiCommand
                 Else
                     tempGenre = tempGenre.Replace("[", "").Replace("]", "")
                     tempGenre = tempGenre.Replace("""", "")
-                    tempGenre = tempGenre.Replace(" ", "").Replace(vbCrLf, "").Trim
+                    tempGenre = tempGenre.Replace(" ", "").Replace(Environment.NewLine, "").Trim
                     .genre = tempGenre
                 End If
 
@@ -490,7 +497,7 @@ Public Module apiCommand
         ' There is no Try here, so a failed request or parse is thrown to the caller. It also uses
         ' apiToken as it stands and never requests one, so a token must already be set.
         Dim tempActorsList As New List(Of classActors)
-        Dim strUrl As String = "https://api.thetvdb.com/series/" & serieId & "/actors"
+        Dim strUrl As String = apiUrl & "/series/" & serieId & "/actors"
         Dim wClient As New Net.WebClient
 
         wClient.Headers("content-type") = "application/json"
@@ -691,7 +698,7 @@ Public Module apiCommand
                                 If IsNothing(newBannerPath) Then Throw New IO.IOException("Banner path outside series folder")
                                 Dim wClient As New Net.WebClient
                                 My.Computer.FileSystem.CreateDirectory(IO.Path.GetDirectoryName(newBannerPath))
-                                wClient.DownloadFile("http://thetvdb.com/banners/" & tempSerie.banner, newBannerPath)
+                                wClient.DownloadFile(bannerUrl & tempSerie.banner, newBannerPath)
                                 wClient.Dispose()
 
                             Catch ex As Exception
@@ -853,7 +860,7 @@ Public Module apiCommand
             If IsNothing(newBannerPath) Then Throw New IO.IOException("Banner path outside series folder")
             Dim wClient As New Net.WebClient
             My.Computer.FileSystem.CreateDirectory(IO.Path.GetDirectoryName(newBannerPath))
-            wClient.DownloadFile("http://thetvdb.com/banners/" & tempAddSerie.banner, newBannerPath)
+            wClient.DownloadFile(bannerUrl & tempAddSerie.banner, newBannerPath)
             wClient.Dispose()
 
         Catch ex As Exception
@@ -892,7 +899,7 @@ Public Module apiCommand
 
         ' Escaping keeps spaces, "&" and similar characters in the name from breaking the query. A
         ' Nothing name searches for "".
-        Dim strUrl As String = "https://api.thetvdb.com/search/series?name=" & Uri.EscapeDataString(If(varSerieName, ""))
+        Dim strUrl As String = apiUrl & "/search/series?name=" & Uri.EscapeDataString(If(varSerieName, ""))
         Dim strAuth As String = "Bearer " & apiToken
         Dim wClient As New Net.WebClient
 

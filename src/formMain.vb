@@ -27,6 +27,26 @@ Public Class formMain
         bWorker_drawSeriesList.RunWorkerAsync()
     End Sub
 
+    Private Sub button_addSerie_Click(sender As Object, e As EventArgs) Handles button_addSerie.Click
+        form_addSeries.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' The worker's completion hides the wait panel again and shows the updated series.
+    ''' </summary>
+    Private Sub bt_updateDb_Click(sender As Object, e As EventArgs) Handles bt_updateDb.Click
+        panel_wait.Show()
+        flp_showHide.Hide()
+        bWorker_updateDatabase.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' getToken starts the timer; it ticks well inside the token's lifetime of a day.
+    ''' </summary>
+    Private Sub tmr_refreshToken_Tick(sender As Object, e As EventArgs) Handles tmr_refreshToken.Tick
+        apiToken = refreshToken()
+    End Sub
+
     Private Sub button_removeSerie_Click(sender As Object, e As EventArgs) Handles button_removeSerie.Click
         ' With no series selected nothing is deleted.
         If selectedSerieId = "" Then Exit Sub

@@ -78,7 +78,7 @@ Public Class form_addSeries
 
                 'Load the serie banner if there is one
                 If s.banner <> "" Then
-                    pb_banner.ImageLocation = "http://thetvdb.com/banners/" + s.banner
+                    pb_banner.ImageLocation = apiCommand.bannerUrl + s.banner
                 Else
                     'If not load the default load image
                     Dim errorImg As New FileStream(Application.StartupPath + "\data\themes\Error.jpg", FileMode.Open, FileAccess.Read)

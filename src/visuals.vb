@@ -511,6 +511,7 @@ Module visuals
         bWorker_drawSeriesList.WorkerReportsProgress = True
         Dim i As Integer = 0
 
+        tempSeriesPanels.Clear()
         If fileCommand.seriesList.Count = 0 Then
             Exit Sub
         End If
@@ -542,8 +543,6 @@ Module visuals
                     End If
             End Select
         Next
-
-        tempSeriesPanels.Clear()
 
 
         Dim config As String = Application.StartupPath & "\data\SO2017.cfg"
@@ -1176,7 +1175,7 @@ Module visuals
                             If ep.filename <> "" Then
                                 Try
                                     ' filename is appended to the banner host as a relative path.
-                                    formMain.pb_episodeBanner.ImageLocation = "http://thetvdb.com/banners/" & ep.filename.ToString
+                                    formMain.pb_episodeBanner.ImageLocation = apiCommand.bannerUrl & ep.filename.ToString
                                 Catch ex As Exception
                                     showError("0", "Couldn't load image: " & ep.filename.ToString)
                                 End Try
@@ -1298,7 +1297,7 @@ Module visuals
                 MsgBox(exMessage)
             End If
         Else
-            Dim exMessage As String = CStr(ex)
+            Dim exMessage As String = If(TypeOf ex Is Exception, ex.ToString, CStr(ex))
             writeErrorLog(Now & "- Error: " & erro & vbNewLine & Now & "Exp Message: " & exMessage)
         End If
     End Sub

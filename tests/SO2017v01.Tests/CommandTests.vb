@@ -18,6 +18,9 @@ Public Class CommandTests
         Click(Window.button_removeSerie)
         Assert.False(Directory.Exists(Path.Combine(SeriesDir, "702")))
         Assert.Equal({"701"}, ListedIds())
+        Click(Find(Find(Window.flp_seriesList, "panel_701"), "lb_airs"))
+        Click(Window.button_removeSerie)
+        Assert.Empty(ListedIds())
     End Sub
 
     <Fact>
@@ -92,13 +95,7 @@ Public Class CommandTests
     Public Sub OverrideLastUpdateSetsEveryLastUpdatedTo1()
         WriteSeries(MakeSerie("731", "Old", MakeEp(1, 1, -5, False)))
         Ui.Open()
-        Dim options As formOptions = Nothing
-        Ui.Run(Sub()
-                   options = New formOptions()
-                   options.Show()
-               End Sub)
-        ClickClosing(options.bt_overrideLastUpdate)
-        Window.Invoke(Sub() options.Close())
+        OverrideLastUpdate()
         Assert.Equal({"1", "1"}, XmlOf("731").Descendants("lastUpdated").Select(Function(x) x.Value))
         Assert.Equal("1", getSerie("731").episodes.Single().lastUpdated)
     End Sub

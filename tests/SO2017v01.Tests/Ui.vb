@@ -46,11 +46,17 @@ Public Module Ui
         Idle()
     End Sub
 
+    ''' <summary>
+    ''' A worker reads as idle just before its completion is posted to the window's thread, so it
+    ''' must read idle three times running; each check runs after what was posted before it.
+    ''' </summary>
     Public Sub Idle()
-        Do
+        Dim quiet As Integer = 0
+        Do While quiet < 3
             Thread.Sleep(30)
-        Loop While CBool(Window.Invoke(Function() bWorker_drawSeriesList.IsBusy OrElse bWorker_drawEpisodesList.IsBusy OrElse bWorker_addSerie.IsBusy OrElse bWorker_updateDatabase.IsBusy))
-        Window.Invoke(Sub() Application.DoEvents())
+            Dim busy As Boolean = CBool(Window.Invoke(Function() bWorker_drawSeriesList.IsBusy OrElse bWorker_drawEpisodesList.IsBusy OrElse bWorker_addSerie.IsBusy OrElse bWorker_updateDatabase.IsBusy))
+            quiet = If(busy, 0, quiet + 1)
+        Loop
     End Sub
 
     ''' <summary>
@@ -87,6 +93,20 @@ Public Module Ui
         closer.Start()
         Click(c)
         closer.Join()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks Override last update in an options window shown beside the main window, and closes
+    ''' its message.
+    ''' </summary>
+    Public Sub OverrideLastUpdate()
+        Dim options As formOptions = Nothing
+        Run(Sub()
+                options = New formOptions()
+                options.Show()
+            End Sub)
+        ClickClosing(options.bt_overrideLastUpdate)
+        Window.Invoke(Sub() options.Close())
     End Sub
 
     ''' <summary>
