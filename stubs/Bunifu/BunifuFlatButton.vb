@@ -1,7 +1,5 @@
 ' Stand-in for the third-party Bunifu flat button control, which no package registry serves.
 ' A plain Control that paints its colours, icon and text, with only the members the program sets.
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace Bunifu.Framework.UI
     Public Class BunifuFlatButton
