@@ -54,8 +54,7 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub SeasonButtonListsItsEpisodesAndGoBackReturns()
-        Click(Find(Row(), "bt_episodes"))
-        Click(Find(Window.flp_seasons, "bt_season2"))
+        OpenSeason("401", "2")
         Assert.Equal({"flp_episodesBar", "pnl_episodes1", "pnl_episodes2"}, Window.flp_episodesList.Controls.Cast(Of Control).Select(Function(c) c.Name))
         Assert.Equal(515, Window.flp_episodesList.Height)
         Click(Find(Window.flp_seasons, "bt_goBack"))
@@ -66,8 +65,7 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub ClickOnAnEpisodeRowFillsTheEpisodeTab()
-        Click(Find(Row(), "bt_episodes"))
-        Click(Find(Window.flp_seasons, "bt_season2"))
+        OpenSeason("401", "2")
         Click(Window.flp_episodesList.Controls(2).Controls(1))
         Assert.Equal(1, Window.tab_main.SelectedIndex)
         Assert.StartsWith("Overview: Plot 2", Window.rtb_episodeDetails.Text)
@@ -79,8 +77,7 @@ Public Class BrowseTests
     ''' </summary>
     <Fact>
     Public Sub TickAndUntickMarkAcrossSeasons()
-        Click(Find(Row(), "bt_episodes"))
-        Click(Find(Window.flp_seasons, "bt_season2"))
+        OpenSeason("401", "2")
         Click(Find(Window.flp_episodesList.Controls(2), "cb_viewed"))
         Assert.Equal({"true", "true", "true", "true", "true"}, Viewed())
         Click(Find(Window.flp_episodesList.Controls(1), "cb_viewed"))

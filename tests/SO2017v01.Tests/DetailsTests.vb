@@ -25,8 +25,7 @@ Public Class DetailsTests
     End Sub
 
     Private Sub SelectEpisode2()
-        Click(Find(Find(Window.flp_seriesList, "panel_901"), "bt_episodes"))
-        Click(Find(Window.flp_seasons, "bt_season1"))
+        OpenSeason("901", "1")
         Click(Window.flp_episodesList.Controls(2).Controls(1))
     End Sub
 

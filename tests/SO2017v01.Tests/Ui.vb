@@ -110,6 +110,14 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' Clicks the series row's Episodes button, then the season's button on the season bar.
+    ''' </summary>
+    Public Sub OpenSeason(serieId As String, season As String)
+        Click(Find(Find(Window.flp_seriesList, "panel_" & serieId), "bt_episodes"))
+        Click(Find(Window.flp_seasons, "bt_season" & season))
+    End Sub
+
+    ''' <summary>
     ''' The first control of that name inside the parent, at any depth.
     ''' </summary>
     Public Function Find(parent As Control, name As String) As Control
