@@ -904,11 +904,9 @@ Module visuals
                         Dim pnl_episodes As New Panel
                         With pnl_episodes
                             .Name = "pnl_episodes" & currentEp.ToString
-                            ' The tag is the row's position in this season's list, counted from 1,
-                            ' not the episode's airedEpisodeNumber. pnl_episodes_Click matches
-                            ' this value against airedEpisodeNumber, so the two agree only when
-                            ' the season's episodes come in order from 1 with no gaps.
-                            .Tag = currentEp.ToString
+                            ' The tag is the episode's airedEpisodeNumber, which pnl_episodes_Click
+                            ' matches against the season's episodes.
+                            .Tag = ep.airedEpisodeNumber
                             .Height = 25
                             .Width = 500
                             .BorderStyle = BorderStyle.FixedSingle
@@ -923,7 +921,7 @@ Module visuals
                                 With cb_viewed
                                     .Location = New Point(15, 3)
                                     .Name = "cb_viewed"
-                                    .Tag = currentEp.ToString
+                                    .Tag = ep.airedEpisodeNumber
                                     .BackColor = panel_serieNormalColor
                                     .ForeColor = panel_serieLabelNormalColor
                                     ' Only "true", in any case, counts as viewed; an empty or
@@ -951,7 +949,7 @@ Module visuals
                                     .Text = fileCommand.readLineTextFile(langPath, 8)
                                 End If
                                 .Location = New Point(60, 5)
-                                .Tag = currentEp.ToString
+                                .Tag = ep.airedEpisodeNumber
                                 .BackColor = panel_serieNormalColor
                                 .ForeColor = panel_serieLabelNormalColor
                                 .AutoSize = True
@@ -967,7 +965,7 @@ Module visuals
                                     .Text = fileCommand.readLineTextFile(langPath, 8)
                                 End If
                                 .Location = New Point(100, 5)
-                                .Tag = currentEp.ToString
+                                .Tag = ep.airedEpisodeNumber
                                 .BackColor = panel_serieNormalColor
                                 .ForeColor = panel_serieLabelNormalColor
                                 .AutoSize = True
@@ -983,7 +981,7 @@ Module visuals
                                     .Text = fileCommand.readLineTextFile(langPath, 8)
                                 End If
                                 .Location = New Point(180, 5)
-                                .Tag = currentEp.ToString
+                                .Tag = ep.airedEpisodeNumber
                                 .BackColor = panel_serieNormalColor
                                 .ForeColor = panel_serieLabelNormalColor
                                 .AutoSize = True
@@ -1154,7 +1152,7 @@ Module visuals
 
     Private Sub pnl_episodes_Click(sender As Object, e As EventArgs)
         ' The header bar and any control without a tag are ignored. The checkbox, the labels and
-        ' the row panel all carry the row position in Tag, so a click on any of them selects the
+        ' the row panel all carry the episode number in Tag, so a click on any of them selects the
         ' row.
         If sender.name.ToString <> "flp_episodesBar" And sender.tag <> "" Then
 
@@ -1204,8 +1202,6 @@ Module visuals
             ' state the user has just set.
             If sender.name.ToString = "cb_viewed" Then
                 If sender.checkstate.ToString = "Checked" Then
-                    ' selectedEpisode is the row position taken from Tag, passed on as the episode
-                    ' number.
                     markSeenEp(selectedSerieId, selectedSeason, selectedEpisode)
                 Else
                     markUnSeenEp(selectedSerieId, selectedSeason, selectedEpisode)

@@ -5,11 +5,11 @@ Public Class BrowseTests
     Implements IDisposable
 
     ''' <summary>
-    ''' Two seasons and a special; S01E02 is the next to see, S02E02 airs in a week.
+    ''' Two seasons and a special; season 1 goes 1, 2, 10, S01E02 is the next to see, S02E02 airs in a week.
     ''' </summary>
     Public Sub New()
         WriteSeries(MakeSerie("401", "Alpha", MakeEp(0, 1, -400, False), MakeEp(1, 1, -300, True), MakeEp(1, 2, -290, False),
-                              MakeEp(2, 1, -10, False), MakeEp(2, 2, 7, False)))
+                              MakeEp(1, 10, -280, False), MakeEp(2, 1, -10, False), MakeEp(2, 2, 7, False)))
         Ui.Open()
     End Sub
 
@@ -39,8 +39,8 @@ Public Class BrowseTests
     <Fact>
     Public Sub SeenPlusOneMarksTheNextEpisodeAndRedraws()
         Click(Find(Row(), "bt_upEp"))
-        Assert.Equal({"true", "true", "true", "false", "false"}, Viewed())
-        Assert.StartsWith("To see: S02E01", Find(Row(), "lb_toSeeEp").Text)
+        Assert.Equal({"true", "true", "true", "false", "false", "false"}, Viewed())
+        Assert.StartsWith("To see: S01E10", Find(Row(), "lb_toSeeEp").Text)
     End Sub
 
     <Fact>
@@ -65,24 +65,25 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub ClickOnAnEpisodeRowFillsTheEpisodeTab()
-        OpenSeason("401", "2")
-        Click(Window.flp_episodesList.Controls(2).Controls(1))
+        OpenSeason("401", "1")
+        Click(Window.flp_episodesList.Controls(3).Controls(1))
         Assert.Equal(1, Window.tab_main.SelectedIndex)
-        Assert.StartsWith("Overview: Plot 2", Window.rtb_episodeDetails.Text)
-        Assert.Equal("IMDB:http://www.imdb.com/title/tt2", Window.bt_episodeImdb.Text)
+        Assert.StartsWith("Overview: Plot 10", Window.rtb_episodeDetails.Text)
+        Assert.Equal("IMDB:http://www.imdb.com/title/tt10", Window.bt_episodeImdb.Text)
     End Sub
 
     ''' <summary>
-    ''' Ticking S02E02 marks every earlier episode seen; unticking S02E01 unmarks it and all after it.
+    ''' Ticking S01E10, the third row, marks it and every earlier episode seen; unticking S01E02
+    ''' unmarks it and all after it.
     ''' </summary>
     <Fact>
     Public Sub TickAndUntickMarkAcrossSeasons()
-        OpenSeason("401", "2")
+        OpenSeason("401", "1")
+        Click(Find(Window.flp_episodesList.Controls(3), "cb_viewed"))
+        Assert.Equal({"true", "true", "true", "true", "false", "false"}, Viewed())
         Click(Find(Window.flp_episodesList.Controls(2), "cb_viewed"))
-        Assert.Equal({"true", "true", "true", "true", "true"}, Viewed())
-        Click(Find(Window.flp_episodesList.Controls(1), "cb_viewed"))
-        Assert.Equal({"true", "true", "true", "false", "false"}, Viewed())
-        Assert.False(CType(Find(Window.flp_episodesList.Controls(2), "cb_viewed"), CheckBox).Checked)
+        Assert.Equal({"true", "true", "false", "false", "false", "false"}, Viewed())
+        Assert.False(CType(Find(Window.flp_episodesList.Controls(3), "cb_viewed"), CheckBox).Checked)
     End Sub
 
     <Fact>
@@ -92,7 +93,7 @@ Public Class BrowseTests
         writeSerieToXml(serie)
         Ui.Run(Sub() loadSeriesArray())
         Click(Find(Row(), "bt_upEp"))
-        Assert.Equal({"true", "true", "true", "true", "true"}, Viewed())
+        Assert.Equal({"true", "true", "true", "true", "true", "true"}, Viewed())
         Assert.Equal("     Nothing to see", Find(Row(), "lb_toSeeEp").Text)
     End Sub
 End Class
