@@ -13,7 +13,9 @@ Public Class About
         Me.StartPosition = FormStartPosition.CenterParent
         Me.ClientSize = New Size(280, 95)
         Me.AcceptButton = bt_ok
-        lbl_about.Text = Application.ProductName & " " & Application.ProductVersion
+        ' The program's own file, not the process's entry assembly, which differs when a host loads it.
+        Dim program As Diagnostics.FileVersionInfo = Diagnostics.FileVersionInfo.GetVersionInfo(GetType(About).Assembly.Location)
+        lbl_about.Text = program.ProductName & " " & program.ProductVersion
         Me.Controls.Add(lbl_about)
         Me.Controls.Add(bt_ok)
     End Sub

@@ -86,7 +86,7 @@ Public Class ApiTests
         stale.episodes(2).filePath = "/videos/e2.mkv"
         writeSerieToXml(stale)
         Ui.Run(Sub() loadSeriesArray())
-        OverrideLastUpdate()
+        ClickInOptions(Function(options) options.bt_overrideLastUpdate)
         Click(Window.bt_updateDb)
         Dim serie As XElement = XmlOf("81001")
         Assert.Equal({"A show called The Test Pattern.", "1500000000"}, {serie.<Series>.<overview>.Value, serie.<Series>.<lastUpdated>.Value})

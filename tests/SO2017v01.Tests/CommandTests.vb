@@ -92,10 +92,20 @@ Public Class CommandTests
     End Sub
 
     <Fact>
+    Public Sub AboutFromOptionsShowsTheWholeVersion()
+        WriteSeries()
+        Ui.Open()
+        Dim shown As Label = Nothing
+        ClickInOptions(Function(options) options.lbl_aboutSO, Sub(dialog) shown = CType(dialog, About).lbl_about)
+        Assert.Equal("SO2017v01 4.1.2", shown.Text)
+        Assert.InRange(shown.Right, 0, shown.Parent.ClientSize.Width)
+    End Sub
+
+    <Fact>
     Public Sub OverrideLastUpdateSetsEveryLastUpdatedTo1()
         WriteSeries(MakeSerie("731", "Old", MakeEp(1, 1, -5, False)))
         Ui.Open()
-        OverrideLastUpdate()
+        ClickInOptions(Function(options) options.bt_overrideLastUpdate)
         Assert.Equal({"1", "1"}, XmlOf("731").Descendants("lastUpdated").Select(Function(x) x.Value))
         Assert.Equal("1", getSerie("731").episodes.Single().lastUpdated)
     End Sub

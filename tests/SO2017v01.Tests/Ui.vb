@@ -96,16 +96,16 @@ Public Module Ui
     End Sub
 
     ''' <summary>
-    ''' Clicks Override last update in an options window shown beside the main window, and closes
-    ''' its message.
+    ''' Clicks the picked control of an options window shown beside the main window, and closes the
+    ''' dialog it opens as ClickClosing does.
     ''' </summary>
-    Public Sub OverrideLastUpdate()
+    Public Sub ClickInOptions(pick As Func(Of formOptions, Control), Optional check As Action(Of Form) = Nothing)
         Dim options As formOptions = Nothing
         Run(Sub()
                 options = New formOptions()
                 options.Show()
             End Sub)
-        ClickClosing(options.bt_overrideLastUpdate)
+        ClickClosing(pick(options), check)
         Window.Invoke(Sub() options.Close())
     End Sub
 
