@@ -113,7 +113,7 @@ Public Class form_addSeries
         If Not IsNothing(tempSeriesName) Then
             For Each x In fileCommand.seriesList
                 For Each x2 In tempSeriesName
-                    If x.id = x2.id Then
+                    If x.id = x2.id And x2.seriesName = lb_seriesName.Text Then
                         state = True
                     End If
                 Next

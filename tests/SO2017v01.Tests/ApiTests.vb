@@ -97,6 +97,24 @@ Public Class ApiTests
         Window.Invoke(Sub() My.MyProject.Forms.formSeriesUpdated.Close())
     End Sub
 
+    ''' <summary>
+    ''' The search lists the kept series too: the other one is added, the kept one is not added again.
+    ''' </summary>
+    <Fact>
+    Public Sub AddExitAddsTheSelectedSerieBesideAKeptOne()
+        WriteSeries(MakeSerie("81001", "The Test Pattern", MakeEp(1, 1, -10, True)))
+        Dim kept As String = File.ReadAllText(Path.Combine(SeriesDir, "81001", "81001.xml"))
+        Ui.Open()
+        For Each picked In {1, 0}
+            InAddDialog("pattern", Sub(add)
+                                       add.lb_seriesName.SelectedIndex = picked
+                                       add.bt_addExit.PerformClick()
+                                   End Sub)
+        Next
+        Assert.Equal({"81001", "81002"}, Directory.GetDirectories(SeriesDir).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d))
+        Assert.Equal(kept, File.ReadAllText(Path.Combine(SeriesDir, "81001", "81001.xml")))
+    End Sub
+
     <Fact>
     Public Sub RefreshTimerReplacesTheToken()
         WriteSeries()
