@@ -605,9 +605,9 @@ Module visuals
                     If Not IsNothing(toSee) Then
                         ' Season and episode numbers under 10 get a leading zero, so season "3",
                         ' episode "7" reads S03E07. A season of 0 or below leaves the text empty.
-                        ' CDbl throws on a non-numeric season.
+                        ' CDbl throws on a non-numeric season; an episode without a number reads E0.
                         If CDbl(toSee.airedSeason) > 0 Then
-                            .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 6) & ":" & IIf(CDbl(toSee.airedSeason) < 10, " S0", " S") & toSee.airedSeason & IIf(CDbl(toSee.airedEpisodeNumber) < 10, "E0", "E") & toSee.airedEpisodeNumber & "  " & toSee.firstAired
+                            .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 6) & ":" & IIf(CDbl(toSee.airedSeason) < 10, " S0", " S") & toSee.airedSeason & IIf(Val(toSee.airedEpisodeNumber) < 10, "E0", "E") & toSee.airedEpisodeNumber & "  " & toSee.firstAired
                         End If
 
                     Else
@@ -1222,14 +1222,12 @@ Module visuals
             ' and all later seasons are set unseen. Unchecking S02E05 leaves season 1 and
             ' S02E01–E04 seen, and S02E05 onward unseen.
             ep.viewed = "true"
-            ' And does not short-circuit, so CInt runs on every episode's number, not only on
-            ' those in this season.
-            If ep.airedSeason = seasonNumber And CInt(ep.airedEpisodeNumber) >= CInt(epNumber) Then
+            ' Val reads an episode stored without a number as 0, so it comes before the others.
+            If ep.airedSeason = seasonNumber And Val(ep.airedEpisodeNumber) >= Val(epNumber) Then
                 ep.viewed = "false"
             End If
-            ' CInt is also applied to every episode's season. A later season is unseen whatever
-            ' its episode number.
-            If CInt(ep.airedSeason) > CInt(seasonNumber) Then
+            ' A later season is unseen whatever its episode number.
+            If Val(ep.airedSeason) > Val(seasonNumber) Then
                 ep.viewed = "false"
             End If
         Next
@@ -1262,11 +1260,10 @@ Module visuals
             ' Episodes are marked seen in list order up to and including the clicked one, which is
             ' why the exit test comes after the assignment. This means "everything before it" only
             ' when episodes are listed by season and then by episode. For example, checking S02E03
-            ' marks all of season 1 and S02E01–E03. And evaluates both sides, so every episode
-            ' reached must have a season and number that CInt can convert.
+            ' marks all of season 1 and S02E01–E03. An episode without a number reads as 0.
             For Each ep As Episode In currentSerie.episodes
                 ep.viewed = "true"
-                If ep.airedSeason = seasonNumber And CInt(ep.airedEpisodeNumber) = CInt(epNumber) Then
+                If ep.airedSeason = seasonNumber And Val(ep.airedEpisodeNumber) = Val(epNumber) Then
                     Exit For
                 End If
             Next

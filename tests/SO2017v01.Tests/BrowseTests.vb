@@ -5,10 +5,13 @@ Public Class BrowseTests
     Implements IDisposable
 
     ''' <summary>
-    ''' Two seasons and a special; season 1 goes 1, 2, 10, S01E02 is the next to see, S02E02 airs in a week.
+    ''' Two seasons and a special without a number; season 1 goes 1, 2, 10, S01E02 is the next to see,
+    ''' S02E02 airs in a week.
     ''' </summary>
     Public Sub New()
-        WriteSeries(MakeSerie("401", "Alpha", MakeEp(0, 1, -400, False), MakeEp(1, 1, -300, True), MakeEp(1, 2, -290, False),
+        Dim special As Episode = MakeEp(0, 1, -400, False)
+        special.airedEpisodeNumber = ""
+        WriteSeries(MakeSerie("401", "Alpha", special, MakeEp(1, 1, -300, True), MakeEp(1, 2, -290, False),
                               MakeEp(1, 10, -280, False), MakeEp(2, 1, -10, False), MakeEp(2, 2, 7, False)))
         Ui.Open()
     End Sub
@@ -103,8 +106,11 @@ Public Class RowLabelTests
     Public Sub RowsShowToSeeNextAndTheirColours()
         Dim ended As Serie = MakeSerie("411", "Ended", MakeEp(1, 1, -50, True))
         ended.status = "Ended"
-        WriteSeries(MakeSerie("410", "Airing", MakeEp(1, 9, -3, False), MakeEp(1, 10, 0, False)), ended)
+        Dim unnumbered As Serie = MakeSerie("412", "Unnumbered", MakeEp(1, 1, -2, False))
+        unnumbered.episodes(0).airedEpisodeNumber = ""
+        WriteSeries(MakeSerie("410", "Airing", MakeEp(1, 9, -3, False), MakeEp(1, 10, 0, False)), ended, unnumbered)
         Ui.Open()
+        Assert.Equal({"410", "411", "412"}, ListedIds())
         Dim airing As Control = Find(Window.flp_seriesList, "panel_410")
         Assert.Equal("To see: S01E09  " & Today.AddDays(-3).ToString("yyyy-MM-dd"), Find(airing, "lb_toSeeEp").Text)
         Assert.Equal("Next:S01E10  " & Today.ToString("yyyy-MM-dd"), Find(airing, "lb_nextEp").Text)
