@@ -794,7 +794,9 @@ Module visuals
     Private Sub bWorker_bWorker_drawSeriesListWorkCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_drawSeriesList.RunWorkerCompleted
 
         ' Runs on the thread that called RunWorkerAsync once DoWork returns. The rows built there
-        ' replace the previous rows in flp_seriesList.
+        ' replace the previous rows in flp_seriesList; when DoWork failed, these are the rows built
+        ' before the failure, and the error is shown.
+        If e.Error IsNot Nothing Then showError("5", e.Error)
         formMain.panel_wait.Hide()
 
         formMain.flp_seriesList.Controls.Clear()

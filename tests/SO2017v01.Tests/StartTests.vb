@@ -8,6 +8,22 @@ Public Class StartTests
         Assert.True(Window.flp_showHide.Visible)
         Ui.CloseWindow()
     End Sub
+
+    ''' <summary>
+    ''' A banner file cut short stops the drawing at its series: the rows drawn so far are shown and
+    ''' the error is told.
+    ''' </summary>
+    <Fact>
+    Public Sub ListThatCannotBeDrawnWhollySaysSo()
+        Dim broken As Serie = MakeSerie("204", "Beta")
+        broken.banner = "graphical/204.jpg"
+        WriteSeries(MakeSerie("203", "Alpha"), broken)
+        Directory.CreateDirectory(Path.Combine(SeriesDir, "204", "graphical"))
+        File.WriteAllText(Path.Combine(SeriesDir, "204", "graphical", "204.jpg"), "cut short")
+        Assert.Single(Messages(Sub() Ui.Open()))
+        Assert.Equal({"203"}, ListedIds())
+        Ui.CloseWindow()
+    End Sub
 End Class
 
 Public Class ConfigTests

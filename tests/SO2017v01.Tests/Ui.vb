@@ -96,6 +96,35 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' Runs the action while a watcher closes with OK each message box shown meanwhile, on any
+    ''' thread, and gives their texts, read from Mono's message box form.
+    ''' </summary>
+    Public Function Messages(action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Dim acting As Boolean = True
+        Dim watcher As New Thread(Sub()
+                                      Dim boxes As Form() = {}
+                                      Do While acting OrElse boxes.Length > 0
+                                          Thread.Sleep(50)
+                                          If pump Is Nothing Then Continue Do
+                                          boxes = CType(pump.Invoke(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()), Form())
+                                          For Each box In boxes.Where(Function(b) handled.Add(b))
+                                              box.Invoke(Sub()
+                                                             texts.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)))
+                                                             box.DialogResult = DialogResult.OK
+                                                         End Sub)
+                                          Next
+                                      Loop
+                                  End Sub)
+        watcher.Start()
+        action()
+        acting = False
+        watcher.Join()
+        Return texts
+    End Function
+
+    ''' <summary>
     ''' Clicks the picked control of an options window shown beside the main window, and closes the
     ''' dialog it opens as ClickClosing does.
     ''' </summary>
