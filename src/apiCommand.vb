@@ -105,7 +105,7 @@ Public Module apiCommand
                         wClient.Headers("Authorization") = strAuth
 
                         Dim returnstring As Byte() = wClient.DownloadData(strUrl)
-                        Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.Default.GetString(returnstring))
+                        Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.UTF8.GetString(returnstring))
                         ' The page count comes from links.last in every response. The loop stops
                         ' once tempPage passes it. Example: last = 3 fetches pages 1, 2 and 3,
                         ' then exits on the fourth pass.
@@ -124,7 +124,7 @@ Public Module apiCommand
                             If IsNothing(ep.airedSeason) Then
                                 ep.airedSeason = "0"
 
-                            ElseIf ep.airedSeason <> "0" And ep.airedEpisodeNumber = 0 Then
+                            ElseIf ep.airedSeason <> "0" And ep.airedEpisodeNumber = "0" Then
                                 ep.airedSeason = "0"
                             End If
 
@@ -258,7 +258,7 @@ Public Module apiCommand
             wClient.Headers("Authorization") = strAuth
 
             Dim returnstring As Byte() = wClient.DownloadData(strUrl)
-            Dim jsonString As String = System.Text.Encoding.Default.GetString(returnstring)
+            Dim jsonString As String = System.Text.Encoding.UTF8.GetString(returnstring)
             wClient.Dispose()
 
             Dim jsonList As JObject = JObject.Parse(jsonString)
@@ -358,8 +358,8 @@ Public Module apiCommand
 
         Catch ex As Exception
             showError("2", ex)
-            ' Any failure returns Nothing instead of the partly filled episode. The update loop
-            ' checks for this.
+            ' Any failure returns Nothing instead of the partly filled episode. The update and add
+            ' loops check for this.
             Return Nothing
         End Try
 
@@ -390,7 +390,7 @@ Public Module apiCommand
             wClient.Headers("Authorization") = strAuth
 
             Dim returnstring As Byte() = wClient.DownloadData(strUrl)
-            Dim jsonString As String = System.Text.Encoding.Default.GetString(returnstring)
+            Dim jsonString As String = System.Text.Encoding.UTF8.GetString(returnstring)
             wClient.Dispose()
 
             Dim jsonList As JObject = JObject.Parse(jsonString)
@@ -494,37 +494,45 @@ Public Module apiCommand
 #Region "Get Actors"
     'GET ACTOR via ID
     Public Function getActorsFromJson(ByVal serieId As String) As List(Of classActors)
-        ' There is no Try here, so a failed request or parse is thrown to the caller. It also uses
-        ' apiToken as it stands and never requests one, so a token must already be set.
+        ' A failed request or parse, such as the not-found reply for a serie without actors, is
+        ' logged and gives Nothing. It uses apiToken as it stands and never requests one, so a
+        ' token must already be set.
         Dim tempActorsList As New List(Of classActors)
         Dim strUrl As String = apiUrl & "/series/" & serieId & "/actors"
         Dim wClient As New Net.WebClient
 
-        wClient.Headers("content-type") = "application/json"
-        wClient.Headers("Authorization") = "Bearer " & apiToken
-        Dim returnstring As Byte() = wClient.DownloadData(strUrl)
-        Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.Default.GetString(returnstring))
+        Try
+            wClient.Headers("content-type") = "application/json"
+            wClient.Headers("Authorization") = "Bearer " & apiToken
+            Dim returnstring As Byte() = wClient.DownloadData(strUrl)
+            wClient.Dispose()
+            Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.UTF8.GetString(returnstring))
 
-        Dim jsonCurrentObject As New Object()
-        jsonCurrentObject = jsonList.SelectToken("data")
+            Dim jsonCurrentObject As New Object()
+            jsonCurrentObject = jsonList.SelectToken("data")
 
-        For Each singleActor As JObject In jsonCurrentObject
-            Dim newActor As New classActors
-            With newActor
-                .id = singleActor.SelectToken("id")
-                If IsNothing(.id) Then .id = ""
+            For Each singleActor As JObject In jsonCurrentObject
+                Dim newActor As New classActors
+                With newActor
+                    .id = singleActor.SelectToken("id")
+                    If IsNothing(.id) Then .id = ""
 
-                .name = singleActor.SelectToken("name")
-                If IsNothing(.name) Then .name = ""
+                    .name = singleActor.SelectToken("name")
+                    If IsNothing(.name) Then .name = ""
 
-                .role = singleActor.SelectToken("role")
-                If IsNothing(.role) Then .role = ""
+                    .role = singleActor.SelectToken("role")
+                    If IsNothing(.role) Then .role = ""
 
-                .image = singleActor.SelectToken("image")
-                If IsNothing(.image) Then .image = ""
-            End With
-            tempActorsList.Add(newActor)
-        Next
+                    .image = singleActor.SelectToken("image")
+                    If IsNothing(.image) Then .image = ""
+                End With
+                tempActorsList.Add(newActor)
+            Next
+
+        Catch ex As Exception
+            showError("0", ex)
+            Return Nothing
+        End Try
 
         Return tempActorsList
     End Function
@@ -588,9 +596,9 @@ Public Module apiCommand
                         .comments = singleSerie.comments
                         .seriesPath = singleSerie.seriesPath
 
-                        'actors update
+                        'actors update; when they cannot be fetched, the stored ones are kept
                         Dim tempActors As List(Of classActors) = getActorsFromJson(singleSerie.id)
-                        If Not IsNothing(tempActors) Then .actors = tempActors
+                        .actors = If(tempActors, singleSerie.actors)
 
                         'XPATH reads genre attribute from single serie elements, so I put it back in the new inserted serie.
                         .genre = tempSerie.genre
@@ -781,20 +789,20 @@ Public Module apiCommand
         Dim localCounter As Integer = 0
 
 
-        Dim tempEpisodeList As List(Of Episode) = getEpisodeListFromJson(tempAddSerie.id)
+        ' Stops without saving when the serie or the episode list is Nothing, before either is
+        ' read. Actors that cannot be fetched leave Nothing, which is saved as an empty Actor.
+        Dim tempEpisodeList As List(Of Episode) = If(IsNothing(tempAddSerie), Nothing, getEpisodeListFromJson(tempAddSerie.id))
+
+        If IsNothing(tempAddSerie) Or IsNothing(tempEpisodeList) Then
+            MsgBox("Failed to save serie")
+            Exit Sub
+        End If
 
         Dim actorsList As List(Of classActors) = getActorsFromJson(tempAddSerie.id)
 
         tempAddSerie.episodes = tempEpisodeList
 
         tempAddSerie.actors = actorsList
-
-        ' Stops without saving when the serie or the episode list is Nothing. The actors call
-        ' above has already run by then, and its exceptions are not caught here.
-        If IsNothing(tempAddSerie) Or IsNothing(tempEpisodeList) Then
-            MsgBox("Failed to save serie")
-            Exit Sub
-        End If
 
 
         With tempAddSerie
@@ -816,10 +824,10 @@ Public Module apiCommand
             bWorker_addSerie.ReportProgress(CInt(localCounter / tempAddSerie.episodes.Count * 100))
             'Updating single episode
             Dim updatedEp As Episode
-            ' On success mergeExtraEpisodeFromJson returns the same object it was given, so the
-            ' viewed, comments and filePath values set below land on the episode stored in
-            ' tempAddSerie.episodes.
-            updatedEp = mergeExtraEpisodeFromJson(ep)
+            ' On success mergeExtraEpisodeFromJson returns the same object it was given, and on
+            ' failure the episode is kept without its details, so the viewed, comments and filePath
+            ' values set below land on the episode stored in tempAddSerie.episodes.
+            updatedEp = If(mergeExtraEpisodeFromJson(ep), ep)
 
             'Setting variables for UserData
             If updatedEp.airedSeason = "0" Then
@@ -908,7 +916,7 @@ Public Module apiCommand
             wClient.Headers("Authorization") = strAuth
             Dim returnstring As Byte() = wClient.DownloadData(strUrl)
 
-            Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.Default.GetString(returnstring))
+            Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.UTF8.GetString(returnstring))
 
             Dim jsonCurrentObject As New Object()
             Dim tempListSerieName As New List(Of serieName)

@@ -72,9 +72,9 @@ Public Class form_addSeries
     Private Sub lb_seriesName_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lb_seriesName.SelectedIndexChanged
         'Search the Series by the Name in the list box
         For Each s As serieName In tempSeriesName
-            ' Matching is by display text, so with duplicate names each match rewrites banner and
-            ' details and the last one stays.
-            If s.seriesName = lb_seriesName.Text Then
+            ' The list box holds the results in their order, so its selected index picks one result
+            ' even when two share a name.
+            If tempSeriesName.IndexOf(s) = lb_seriesName.SelectedIndex Then
 
                 'Load the serie banner if there is one
                 If s.banner <> "" Then
@@ -113,13 +113,13 @@ Public Class form_addSeries
         If Not IsNothing(tempSeriesName) Then
             For Each x In fileCommand.seriesList
                 For Each x2 In tempSeriesName
-                    If x.id = x2.id And x2.seriesName = lb_seriesName.Text Then
+                    If x.id = x2.id And tempSeriesName.IndexOf(x2) = lb_seriesName.SelectedIndex Then
                         state = True
                     End If
                 Next
             Next
             For Each s As serieName In tempSeriesName
-                If s.seriesName = lb_seriesName.Text And state = False Then
+                If tempSeriesName.IndexOf(s) = lb_seriesName.SelectedIndex And state = False Then
                     apiCommand.addSerie(s.id)
                 End If
             Next

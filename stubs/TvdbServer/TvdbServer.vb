@@ -80,7 +80,7 @@ Public Class TvdbServer
             Send(context, 200, NewToken())
         ElseIf parts(0) = "search" AndAlso parts.Length = 2 AndAlso parts(1) = "series" Then
             Dim name As String = If(request.QueryString("name"), "")
-            Dim found = From s In series Where CStr(s("seriesName")).IndexOf(name, StringComparison.OrdinalIgnoreCase) >= 0
+            Dim found = From s In series Where If(CStr(s("seriesName")), "").IndexOf(name, StringComparison.OrdinalIgnoreCase) >= 0
                         Select Pick(s, "banner", "firstAired", "id", "network", "overview", "seriesName", "status")
             Send(context, 200, New JObject From {{"data", New JArray(found)}})
         Else
