@@ -193,8 +193,8 @@ Module visuals
             .Textcolor = lefttopMenuTextColor
 
             .Text = fileCommand.readLineTextFile(langPath, 1)
-            ' If the icon cannot be read, themeError is set and IconZoom 0 leaves the button with
-            ' text only.
+            ' If the icon cannot be read, themeError is set and the button keeps no image, so
+            ' IconZoom 0 leaves it with text only.
             Try
                 Dim fsIcon As New System.IO.FileStream(themePath & "\1.png", System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 .Iconimage = Image.FromStream(fsIcon)
@@ -202,7 +202,7 @@ Module visuals
                 fsIcon.Close()
             Catch ex As Exception
                 themeError = True
-                .Iconimage.Dispose()
+                .Iconimage = Nothing
                 .IconZoom = 0
             End Try
         End With
@@ -221,7 +221,7 @@ Module visuals
                 fsIcon.Close()
             Catch ex As Exception
                 themeError = True
-                .Iconimage.Dispose()
+                .Iconimage = Nothing
                 .IconZoom = 0
             End Try
         End With
@@ -239,7 +239,7 @@ Module visuals
                 fsIcon.Close()
             Catch ex As Exception
                 themeError = True
-                .Iconimage.Dispose()
+                .Iconimage = Nothing
                 .IconZoom = 0
             End Try
         End With
@@ -258,7 +258,7 @@ Module visuals
                 fsIcon.Close()
             Catch ex As Exception
                 themeError = True
-                .Iconimage.Dispose()
+                .Iconimage = Nothing
                 .IconZoom = 0
             End Try
         End With
@@ -279,7 +279,7 @@ Module visuals
                 fsIcon.Close()
             Catch ex As Exception
                 themeError = True
-                .Iconimage.Dispose()
+                .Iconimage = Nothing
                 .IconZoom = 0
             End Try
         End With
@@ -299,7 +299,7 @@ Module visuals
                 fsIcon.Close()
             Catch ex As Exception
                 themeError = True
-                .Iconimage.Dispose()
+                .Iconimage = Nothing
                 .IconZoom = 0
             End Try
         End With

@@ -24,6 +24,23 @@ Public Class StartTests
         Assert.Equal({"203"}, ListedIds())
         Ui.CloseWindow()
     End Sub
+
+    ''' <summary>
+    ''' A theme folder without its icons: the series are listed, and the top menu buttons keep no icon.
+    ''' </summary>
+    <Fact>
+    Public Sub ThemeWithoutIconsLeavesTheButtonsWithoutIcons()
+        WriteSeries(MakeSerie("205", "Alpha"))
+        KeepingConfig(Sub()
+                          Dim lines As String() = File.ReadAllLines(ConfigPath)
+                          lines(6) = "Missing"
+                          File.WriteAllLines(ConfigPath, lines)
+                          Ui.Open()
+                          Assert.Equal({"205"}, ListedIds())
+                          Assert.All({Window.button_addSerie, Window.button_removeSerie, Window.bt_updateDb, Window.button_Options, Window.button_onTop, Window.button_expandRightSide}, Sub(b) Assert.Null(b.Iconimage))
+                          Ui.CloseWindow()
+                      End Sub)
+    End Sub
 End Class
 
 Public Class ConfigTests
