@@ -268,7 +268,7 @@ Public Module apiCommand
             With episode
                 'directors
                 Dim tempDirectors As String
-                tempDirectors = jsonList.SelectToken("data").SelectToken("directors").ToString
+                tempDirectors = jsonList.SelectToken("data").SelectToken("directors")?.ToString
                 If IsNothing(tempDirectors) Then
                     .directors = ""
                 Else
@@ -283,7 +283,7 @@ Public Module apiCommand
 
 
                 'File Name
-                Dim tempFileName As String = jsonList.SelectToken("data").SelectToken("filename").ToString
+                Dim tempFileName As String = jsonList.SelectToken("data").SelectToken("filename")?.ToString
                 If IsNothing(tempFileName) Then
                     .filename = ""
                 Else
@@ -292,7 +292,7 @@ Public Module apiCommand
 
                 'Guest Stars
                 Dim tempGStars As String
-                tempGStars = jsonList.SelectToken("data").SelectToken("guestStars").ToString
+                tempGStars = jsonList.SelectToken("data").SelectToken("guestStars")?.ToString
                 If IsNothing(tempGStars) Then
                     .guestStars = ""
                 Else
@@ -304,7 +304,7 @@ Public Module apiCommand
 
 
                 'IMDb Id
-                Dim tempIMDb As String = jsonList.SelectToken("data").SelectToken("imdbId").ToString
+                Dim tempIMDb As String = jsonList.SelectToken("data").SelectToken("imdbId")?.ToString
                 If IsNothing(tempIMDb) Then
                     .imdbId = ""
                 Else
@@ -313,7 +313,7 @@ Public Module apiCommand
 
                 'Overview
                 Dim tempOverview As String
-                tempOverview = jsonList.SelectToken("data").SelectToken("overview").ToString
+                tempOverview = jsonList.SelectToken("data").SelectToken("overview")?.ToString
                 If IsNothing(tempOverview) Then
                     .overview = ""
                 Else
@@ -323,7 +323,7 @@ Public Module apiCommand
 
                 'site rating
                 Dim tempSiteRating As String
-                tempSiteRating = jsonList.SelectToken("data").SelectToken("siteRating").ToString
+                tempSiteRating = jsonList.SelectToken("data").SelectToken("siteRating")?.ToString
                 If IsNothing(tempSiteRating) Then
                     .siteRating = ""
                 Else
@@ -333,7 +333,7 @@ Public Module apiCommand
 
                 'site rating count
                 Dim tempSiteRatingCount As String
-                tempSiteRatingCount = jsonList.SelectToken("data").SelectToken("siteRatingCount").ToString
+                tempSiteRatingCount = jsonList.SelectToken("data").SelectToken("siteRatingCount")?.ToString
                 If IsNothing(tempSiteRatingCount) Then
                     .siteRatingCount = ""
                 Else
@@ -343,7 +343,7 @@ Public Module apiCommand
 
                 'writers
                 Dim tempWriters As String
-                tempWriters = jsonList.SelectToken("data").SelectToken("writers").ToString
+                tempWriters = jsonList.SelectToken("data").SelectToken("writers")?.ToString
                 If IsNothing(tempWriters) Then
                     .writers = ""
                 Else
@@ -470,7 +470,7 @@ Public Module apiCommand
 
                 'genre
                 Dim tempGenre As String
-                tempGenre = jsonList.SelectToken("data").SelectToken("genre").ToString
+                tempGenre = jsonList.SelectToken("data").SelectToken("genre")?.ToString
                 If IsNothing(tempGenre) Then
                     .genre = ""
                 Else
