@@ -555,6 +555,7 @@ Module fileCommand
                     ' whole serie, and the remaining folders still load.
                     seriesList.Add(newSerie)
                 Catch ex As Exception
+                    rdr.Close()
                     ' The message shows whatever id and name had been read before the failure.
                     ' Both are empty when the error came before or inside the Series element.
                     visuals.showError("0", "Failed to load serie: " + newSerie.id + " - " + newSerie.seriesName + "! Please go into the SO\data\series\ and delete the serie folder!")
