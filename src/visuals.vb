@@ -799,6 +799,10 @@ Module visuals
         If e.Error IsNot Nothing Then showError("5", e.Error)
         formMain.panel_wait.Hide()
 
+        ' The old rows are disposed, so their window handles are freed.
+        For Each old As Control In formMain.flp_seriesList.Controls.Cast(Of Control).ToArray()
+            old.Dispose()
+        Next
         formMain.flp_seriesList.Controls.Clear()
 
         For Each pnl As Panel In tempSeriesPanels
@@ -996,7 +1000,7 @@ Module visuals
                         tempEpisodesPanels.Add(pnl_episodes)
 
                         i += 1
-                        bWorker_drawEpisodesList.ReportProgress(CInt(i / currentSerie.episodes.Count * 100))
+                        bWorker_drawEpisodesList.ReportProgress(CInt(i / currentSerie.episodes.FindAll(Function(x) x.airedSeason = season).Count * 100))
                         currentEp += 1
                     End If
                 Next
@@ -1022,6 +1026,9 @@ Module visuals
             formMain.panel_wait.Hide()
             formMain.flp_showHide.Visible = True
             formMain.flp_rightSide.Show()
+            For Each old As Control In formMain.flp_episodesList.Controls.Cast(Of Control).ToArray()
+                old.Dispose()
+            Next
             formMain.flp_episodesList.Controls.Clear()
             For Each pnl As Panel In tempEpisodesPanels
                 formMain.flp_episodesList.Controls.Add(pnl)
