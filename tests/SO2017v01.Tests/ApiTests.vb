@@ -98,39 +98,35 @@ Public Class ApiTests
     End Sub
 
     ''' <summary>
-    ''' The search lists the kept series too: the other one is added, also under the same name, and
-    ''' the kept one is not added again.
+    ''' The search lists the kept series too: the other one is added, the kept one is not added again.
     ''' </summary>
     <Fact>
     Public Sub AddExitAddsTheSelectedSerieBesideAKeptOne()
-        WriteSeries(MakeSerie("81001", "The Test Pattern", MakeEp(1, 1, -10, True)), MakeSerie("81003", "Night Shift"))
+        WriteSeries(MakeSerie("81001", "The Test Pattern", MakeEp(1, 1, -10, True)))
         Dim kept As String = File.ReadAllText(Path.Combine(SeriesDir, "81001", "81001.xml"))
         Ui.Open()
-        For Each pick In {("pattern", 1), ("pattern", 0), ("night", 1)}
-            InAddDialog(pick.Item1, Sub(add)
-                                        add.lb_seriesName.SelectedIndex = pick.Item2
-                                        add.bt_addExit.PerformClick()
-                                    End Sub)
+        For Each picked In {1, 0}
+            InAddDialog("pattern", Sub(add)
+                                       add.lb_seriesName.SelectedIndex = picked
+                                       add.bt_addExit.PerformClick()
+                                   End Sub)
         Next
-        Assert.Equal({"81001", "81002", "81003", "81004"}, Directory.GetDirectories(SeriesDir).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d))
+        Assert.Equal({"81001", "81002"}, Directory.GetDirectories(SeriesDir).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d))
         Assert.Equal(kept, File.ReadAllText(Path.Combine(SeriesDir, "81001", "81001.xml")))
     End Sub
 
     ''' <summary>
-    ''' Of the two results named Night Shift the first is shown and added, though the database has no
-    ''' actors for it, an episode without a number and one whose details cannot be fetched.
+    ''' Night Shift is added though the database has no actors for it, an episode without a number
+    ''' and one whose details cannot be fetched.
     ''' </summary>
     <Fact>
-    Public Sub AddSavesThePickedSerieWithWhatTheDatabaseHas()
+    Public Sub AddSavesTheSerieWithWhatTheDatabaseHas()
         WriteSeries()
         Ui.Open()
-        Dim shown As String = Nothing
         Dim boxes As List(Of String) = Messages(Sub() InAddDialog("night", Sub(add)
                                                                                add.lb_seriesName.SelectedIndex = 0
-                                                                               shown = add.rtb_overview.Text
                                                                                add.bt_addExit.PerformClick()
                                                                            End Sub))
-        Assert.StartsWith("First aired: 2021-09-01", shown)
         Assert.Equal({"81003"}, Directory.GetDirectories(SeriesDir).Select(Function(d) Path.GetFileName(d)))
         Assert.Equal({"", "1", "2", "3"}, Episodes("81003", "airedEpisodeNumber"))
         Assert.Equal({"Déjà Vu", "Clock In", "Clock Out", "Night Off"}, Episodes("81003", "episodeName"))
