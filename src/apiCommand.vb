@@ -201,8 +201,8 @@ Public Module apiCommand
             ' lists, 0 to 5, with specials in slot 0.
             For i = 0 To highestSeason
                 Dim tempSeason As New Season
-                Dim tempEpisodeList As New List(Of Episode)
-                tempSeason.ep = tempEpisodeList
+                Dim tempEpsInSeason As New List(Of Episode)
+                tempSeason.ep = tempEpsInSeason
                 seasonList.Add(tempSeason)
 
             Next
@@ -736,14 +736,14 @@ Public Module apiCommand
 
     End Sub
 
-    Private Sub bWorker_bWorker_updateDatabaseProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_updateDatabase.ProgressChanged
+    Private Sub bWorker_updateDatabaseProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_updateDatabase.ProgressChanged
         formMain.lbl_wait.Text = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 17) & " " & e.ProgressPercentage.ToString & "%"
 
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
     End Sub
 
-    Private Sub bWorker_bWorker_updateDatabaseWorkCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_updateDatabase.RunWorkerCompleted
+    Private Sub bWorker_updateDatabaseWorkCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_updateDatabase.RunWorkerCompleted
         ' When the updated-series list is off, it is cleared so it does not grow across runs.
         If readLineTextFile(fileConfig, 26).ToLower = "true".ToLower Then
             formSeriesUpdated.Show()

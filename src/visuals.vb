@@ -785,13 +785,13 @@ Module visuals
 
         Next
     End Sub
-    Private Sub bWorker_bWorker_drawSeriesListProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_drawSeriesList.ProgressChanged
+    Private Sub bWorker_drawSeriesListProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_drawSeriesList.ProgressChanged
         formMain.lbl_wait.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 16) & " " & e.ProgressPercentage.ToString() & "%"
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
     End Sub
 
-    Private Sub bWorker_bWorker_drawSeriesListWorkCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_drawSeriesList.RunWorkerCompleted
+    Private Sub bWorker_drawSeriesListWorkCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_drawSeriesList.RunWorkerCompleted
 
         ' Runs on the thread that called RunWorkerAsync once DoWork returns. The rows built there
         ' replace the previous rows in flp_seriesList; when DoWork failed, these are the rows built
@@ -1010,13 +1010,13 @@ Module visuals
         End If
 
     End Sub
-    Private Sub bWorker_bWorker_drawEpisodesListProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_drawEpisodesList.ProgressChanged
+    Private Sub bWorker_drawEpisodesListProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_drawEpisodesList.ProgressChanged
         formMain.lbl_wait.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 18) & " " & e.ProgressPercentage.ToString() & "%"
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
     End Sub
 
-    Private Sub bWorker_bWorker_drawEpisodesListWorkCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_drawEpisodesList.RunWorkerCompleted
+    Private Sub bWorker_drawEpisodesListWorkCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_drawEpisodesList.RunWorkerCompleted
         If e.Cancelled Then
             MsgBox(e.Error.Message)
         ElseIf e.Error IsNot Nothing Then
