@@ -111,10 +111,7 @@ Public Module apiCommand
                         ' then exits on the fourth pass.
                         numberOfPages = jsonList.SelectToken("links").SelectToken("last")
 
-                        Dim jsonCurrentObject As New Object()
-                        jsonCurrentObject = jsonList.SelectToken("data")
-
-                        For Each singleEpisode As JObject In jsonCurrentObject
+                        For Each singleEpisode As JObject In jsonList.SelectToken("data")
                             Dim ep As New Episode
 
                             ep.airedEpisodeNumber = singleEpisode.SelectToken("airedEpisodeNumber")
@@ -172,9 +169,8 @@ Public Module apiCommand
                         ' A failure on any page discards the pages already read and returns
                         ' Nothing. Callers test IsNothing to tell this apart from the empty list
                         ' returned when there is no token.
-                        tempEpList = Nothing
                         showError("3", ex)
-                        Return tempEpList
+                        Return Nothing
 
 
                     End Try
@@ -190,8 +186,6 @@ Public Module apiCommand
             Dim seasonList As New List(Of Season)
 
             For Each episode As Episode In tempEpList
-                Dim tempSeason As New Season
-
                 If Not episode.airedSeason = "0" Then
                     If episode.airedSeason > highestSeason Then highestSeason = episode.airedSeason
                 End If
@@ -402,15 +396,13 @@ Public Module apiCommand
                     ' A serie with no id or no name is rejected with Nothing. Token failure and
                     ' exceptions instead return the Serie object, which may be empty or partly
                     ' filled.
-                    tempSerie = Nothing
-                    Return tempSerie
+                    Return Nothing
                 End If
 
                 'Name
                 .seriesName = jsonList.SelectToken("data").SelectToken("seriesName")
                 If IsNothing(.seriesName) Then
-                    tempSerie = Nothing
-                    Return tempSerie
+                    Return Nothing
                 End If
 
 
@@ -508,10 +500,7 @@ Public Module apiCommand
             wClient.Dispose()
             Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.UTF8.GetString(returnstring))
 
-            Dim jsonCurrentObject As New Object()
-            jsonCurrentObject = jsonList.SelectToken("data")
-
-            For Each singleActor As JObject In jsonCurrentObject
+            For Each singleActor As JObject In jsonList.SelectToken("data")
                 Dim newActor As New classActors
                 With newActor
                     .id = singleActor.SelectToken("id")
@@ -606,8 +595,7 @@ Public Module apiCommand
                         'episodes*************************
 
                         ''merge other info from first "loading"
-                        Dim tempEpisodeList As New List(Of Episode)
-                        tempEpisodeList = getEpisodeListFromJson(singleSerie.id)
+                        Dim tempEpisodeList As List(Of Episode) = getEpisodeListFromJson(singleSerie.id)
 
                         If Not IsNothing(tempEpisodeList) Then
 
@@ -622,8 +610,7 @@ Public Module apiCommand
                                         If singleExistingEpisode.lastUpdated < singleNewEpisode.lastUpdated Then
                                             'got here if last updated serie is older than last updated episode serie
 
-                                            Dim updatedEp As New Episode
-                                            updatedEp = mergeExtraEpisodeFromJson(singleNewEpisode)
+                                            Dim updatedEp As Episode = mergeExtraEpisodeFromJson(singleNewEpisode)
                                             If Not IsNothing(updatedEp) Then
                                                 singleNewEpisode.guestStars = updatedEp.guestStars
                                                 singleNewEpisode.directors = updatedEp.directors
@@ -842,10 +829,6 @@ Public Module apiCommand
                 updatedEp.filePath = ""
             End If
 
-            ' Only the local reference is cleared. The episode in the list keeps the values set
-            ' above.
-            updatedEp = Nothing
-
 
         Next
 
@@ -918,12 +901,9 @@ Public Module apiCommand
 
             Dim jsonList As JObject = JObject.Parse(System.Text.Encoding.UTF8.GetString(returnstring))
 
-            Dim jsonCurrentObject As New Object()
             Dim tempListSerieName As New List(Of serieName)
 
-            jsonCurrentObject = jsonList.SelectToken("data")
-
-            For Each singleSerie As JObject In jsonCurrentObject
+            For Each singleSerie As JObject In jsonList.SelectToken("data")
                 Dim serie As New serieName
 
 

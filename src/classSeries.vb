@@ -121,8 +121,6 @@ Public Class Serie
 
     'Find the next episode
     Public Function getNextEp(ByVal serie As Serie) As Episode
-        Dim next_episode As New Episode
-
         For Each ep As Episode In serie.episodes
             If ep.firstAired <> "" And CDbl(ep.airedSeason) > 0 Then
                 ' Only "-" is removed, so firstAired must be hyphen-separated; an episode airing

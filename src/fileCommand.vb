@@ -22,11 +22,9 @@ Module fileCommand
     ''' serie as an XML file with the same name as the folder.
     ''' </summary>
     Public Sub loadSeriesArray()
-        Dim xd As XmlDocument = New XmlDocument()
         ' Cleared first so that calling this again replaces the list instead of adding duplicates.
         seriesList.Clear()
         Dim startPathLength As Byte
-        Dim seriesDir As String
         ' Length of the series root prefix, used to cut each folder's own name out of its full
         ' path. For example, with StartupPath C:\App the prefix C:\App\data\series\ is 19
         ' characters, so folder C:\App\data\series\123 yields 123 and the file looked for is
@@ -36,21 +34,17 @@ Module fileCommand
         ' The series root must exist. Directory.GetDirectories throws if it does not, and that
         ' exception is not caught here, so it reaches the caller.
         For Each dir As String In Directory.GetDirectories(Application.StartupPath + "\data\series\")
-            seriesDir = dir
             Dim tmpSerieXml As String
             tmpSerieXml = dir.ToString + "\" + dir.Substring(startPathLength) + ".xml"
             ' Folders without an XML file named after the folder itself are skipped silently and
             ' never reach seriesList.
-            If File.Exists(dir.ToString + "\" + dir.Substring(startPathLength) + ".xml") Then
+            If File.Exists(tmpSerieXml) Then
                 Dim newSerie As New Serie
                 Dim rdr As XmlReader
-                rdr = XmlReader.Create(dir.ToString + "\" + dir.Substring(startPathLength) + ".xml")
+                rdr = XmlReader.Create(tmpSerieXml)
                 Try
                     Dim xmlSerie As XElement = XElement.Load(rdr)
                     Dim nodes As IEnumerable(Of XElement) = xmlSerie.Elements()
-                    Dim tmpArray As String()
-                    Dim role As String
-                    Dim actor As classActors
                     For Each node As XElement In nodes
                         ' Child elements are matched by exact, case-sensitive name, and any other
                         ' name is skipped. Order does not matter, but a second Series element

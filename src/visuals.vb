@@ -545,7 +545,6 @@ Module visuals
         Next
 
 
-        Dim config As String = Application.StartupPath & "\data\SO2017.cfg"
         Dim currentLang As String = Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt"
 
         ' List.Sort() with no comparer uses Serie's own IComparable implementation and throws
@@ -599,7 +598,6 @@ Module visuals
                     .Tag = currentSerie.id
 
                     Dim toSee As Episode = currentSerie.toSee(currentSerie)
-                    nextEp = New Episode
                     nextEp = currentSerie.getNextEp(currentSerie)
 
                     If Not IsNothing(toSee) Then
