@@ -572,7 +572,7 @@ Public Module apiCommand
                 ' A serie is rewritten only when the stored lastUpdated is lower than the
                 ' source's. Otherwise it is left untouched and only the progress counter moves.
                 If singleSerie.lastUpdated < tempSerie.lastUpdated Then
-                    If readLineTextFile(fileConfig, 26).ToLower = "true".ToLower Then tempSeriesUpdated.Add(singleSerie)
+                    If readLineTextFile(fileConfig, 26).ToLower = "true" Then tempSeriesUpdated.Add(singleSerie)
 
 
                     With tempSerie
@@ -732,7 +732,7 @@ Public Module apiCommand
 
     Private Sub bWorker_updateDatabaseWorkCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bWorker_updateDatabase.RunWorkerCompleted
         ' When the updated-series list is off, it is cleared so it does not grow across runs.
-        If readLineTextFile(fileConfig, 26).ToLower = "true".ToLower Then
+        If readLineTextFile(fileConfig, 26).ToLower = "true" Then
             formSeriesUpdated.Show()
         Else
             tempSeriesUpdated.Clear()

@@ -62,13 +62,13 @@ Public Class Serie
         ' stripped. 5 March 2017 gives 20170305.
         Dim convDate As String = Format(data, "yyyy/MM/dd")
         If convDate.Contains("-") Then
-            convDate = convDate.ToString().Replace("-", "")
+            convDate = convDate.Replace("-", "")
         End If
         If convDate.Contains("/") Then
-            convDate = convDate.ToString().Replace("/", "")
+            convDate = convDate.Replace("/", "")
         End If
         If convDate.Contains(".") Then
-            convDate = convDate.ToString().Replace(".", "")
+            convDate = convDate.Replace(".", "")
         End If
         Return convDate
     End Function
@@ -79,13 +79,13 @@ Public Class Serie
         ' 20170305; empty gives 0.
         If data <> "" Then
             If data.Contains("-") Then
-                data = data.ToString().Replace("-", "")
+                data = data.Replace("-", "")
             End If
             If data.Contains("/") Then
-                data = data.ToString().Replace("/", "")
+                data = data.Replace("/", "")
             End If
             If data.Contains(".") Then
-                data = data.ToString().Replace(".", "")
+                data = data.Replace(".", "")
             End If
             Return data
         Else
@@ -112,7 +112,7 @@ Public Class Serie
         For Each ep As Episode In serie.episodes
             ' Returns the first unviewed episode in list order aired on or before today. And
             ' evaluates every operand, so an empty firstAired still reaches replaceDateString.
-            If ep.viewed.ToLower = "False".ToLower And ep.firstAired <> "" And replaceDateString(ep.firstAired) <= replaceDate(Now) Then
+            If ep.viewed.ToLower = "false" And ep.firstAired <> "" And replaceDateString(ep.firstAired) <= replaceDate(Now) Then
                 Return ep
             End If
         Next

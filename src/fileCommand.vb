@@ -29,13 +29,13 @@ Module fileCommand
         ' path. For example, with StartupPath C:\App the prefix C:\App\data\series\ is 19
         ' characters, so folder C:\App\data\series\123 yields 123 and the file looked for is
         ' C:\App\data\series\123\123.xml.
-        startPathLength = (Application.StartupPath & "\data\series\").ToString.Length
+        startPathLength = (Application.StartupPath & "\data\series\").Length
 
         ' The series root must exist. Directory.GetDirectories throws if it does not, and that
         ' exception is not caught here, so it reaches the caller.
         For Each dir As String In Directory.GetDirectories(Application.StartupPath + "\data\series\")
             Dim tmpSerieXml As String
-            tmpSerieXml = dir.ToString + "\" + dir.Substring(startPathLength) + ".xml"
+            tmpSerieXml = dir + "\" + dir.Substring(startPathLength) + ".xml"
             ' Folders without an XML file named after the folder itself are skipped silently and
             ' never reach seriesList.
             If File.Exists(tmpSerieXml) Then
@@ -71,9 +71,9 @@ Module fileCommand
 
                             End If
                             If node.<banner>.Value <> "" Then
-                                If node.<banner>.Value = newSerie.id + ".jpg" And File.Exists(Application.StartupPath + "\data\series\" + newSerie.id.ToString + "\" + newSerie.id + ".jpg") Then
+                                If node.<banner>.Value = newSerie.id + ".jpg" And File.Exists(Application.StartupPath + "\data\series\" + newSerie.id + "\" + newSerie.id + ".jpg") Then
                                     Try
-                                        My.Computer.FileSystem.DeleteFile(Application.StartupPath + "\data\series\" + newSerie.id.ToString + "\" + newSerie.id + ".jpg")
+                                        My.Computer.FileSystem.DeleteFile(Application.StartupPath + "\data\series\" + newSerie.id + "\" + newSerie.id + ".jpg")
                                     Catch ex As Exception
 
                                     End Try
@@ -322,13 +322,13 @@ Module fileCommand
                             ' triggers the forced viewed flag further down.
                             If IsNothing(node.<airedSeason>.Value) Then
                                 If node.<SeasonNumber>.Value <> "" Then
-                                    tmpEpisode.airedSeason = node.<SeasonNumber>.Value.ToString
+                                    tmpEpisode.airedSeason = node.<SeasonNumber>.Value
                                 Else
                                     tmpEpisode.airedSeason = "0"
                                 End If
                             Else
                                 If node.<airedSeason>.Value <> "" Then
-                                    tmpEpisode.airedSeason = node.<airedSeason>.Value.ToString
+                                    tmpEpisode.airedSeason = node.<airedSeason>.Value
                                 Else
                                     tmpEpisode.airedSeason = "0"
                                 End If
@@ -339,7 +339,7 @@ Module fileCommand
                             ' Episode class starts with.
                             If Not IsNothing(node.<absoluteNumber>.Value) Then
                                 If node.<absoluteNumber>.Value <> "" Then
-                                    tmpEpisode.absoluteNumber = node.<absoluteNumber>.Value.ToString
+                                    tmpEpisode.absoluteNumber = node.<absoluteNumber>.Value
                                 ElseIf tmpEpisode.airedSeason = "0" Then
                                     tmpEpisode.absoluteNumber = "0"
                                 End If
@@ -349,7 +349,7 @@ Module fileCommand
 
                             If IsNothing(node.<airedEpisodeNumber>.Value) Then
                                 If node.<EpisodeNumber>.Value <> "" Then
-                                    tmpEpisode.airedEpisodeNumber = node.<EpisodeNumber>.Value.ToString
+                                    tmpEpisode.airedEpisodeNumber = node.<EpisodeNumber>.Value
                                 Else
                                     ' A missing episode number becomes "", not "0", unlike season
                                     ' and absolute number.
@@ -357,155 +357,155 @@ Module fileCommand
                                 End If
                             Else
                                 If node.<airedEpisodeNumber>.Value <> "" Then
-                                    tmpEpisode.airedEpisodeNumber = node.<airedEpisodeNumber>.Value.ToString
+                                    tmpEpisode.airedEpisodeNumber = node.<airedEpisodeNumber>.Value
                                 Else
                                     tmpEpisode.airedEpisodeNumber = ""
                                 End If
                             End If
                             If IsNothing(node.<episodeName>.Value) Then
                                 If node.<EpisodeName>.Value <> "" Then
-                                    tmpEpisode.episodeName = node.<EpisodeName>.Value.ToString
+                                    tmpEpisode.episodeName = node.<EpisodeName>.Value
                                 Else
                                     tmpEpisode.episodeName = ""
                                 End If
                             Else
                                 If node.<episodeName>.Value <> "" Then
-                                    tmpEpisode.episodeName = node.<episodeName>.Value.ToString
+                                    tmpEpisode.episodeName = node.<episodeName>.Value
                                 Else
                                     tmpEpisode.episodeName = ""
                                 End If
                             End If
                             If IsNothing(node.<firstAired>.Value) Then
                                 If node.<FirstAired>.Value <> "" Then
-                                    tmpEpisode.firstAired = node.<FirstAired>.Value.ToString
+                                    tmpEpisode.firstAired = node.<FirstAired>.Value
                                 Else
                                     tmpEpisode.firstAired = ""
                                 End If
                             Else
                                 If node.<firstAired>.Value <> "" Then
-                                    tmpEpisode.firstAired = node.<firstAired>.Value.ToString
+                                    tmpEpisode.firstAired = node.<firstAired>.Value
                                 Else
                                     tmpEpisode.firstAired = ""
                                 End If
                             End If
 
                             If node.<id>.Value <> "" Then
-                                tmpEpisode.id = node.<id>.Value.ToString
+                                tmpEpisode.id = node.<id>.Value
                             Else
                                 tmpEpisode.id = ""
                             End If
                             If IsNothing(node.<lastUpdated>.Value) Then
                                 If node.<lastupdated>.Value <> "" Then
-                                    tmpEpisode.lastUpdated = node.<lastupdated>.Value.ToString
+                                    tmpEpisode.lastUpdated = node.<lastupdated>.Value
                                 Else
                                     tmpEpisode.lastUpdated = ""
                                 End If
                             Else
                                 If node.<lastUpdated>.Value <> "" Then
-                                    tmpEpisode.lastUpdated = node.<lastUpdated>.Value.ToString
+                                    tmpEpisode.lastUpdated = node.<lastUpdated>.Value
                                 Else
                                     tmpEpisode.lastUpdated = ""
                                 End If
                             End If
                             If IsNothing(node.<overview>.Value) Then
                                 If node.<Overview>.Value <> "" Then
-                                    tmpEpisode.overview = node.<Overview>.Value.ToString
+                                    tmpEpisode.overview = node.<Overview>.Value
                                 Else
                                     tmpEpisode.overview = ""
                                 End If
                             Else
                                 If node.<overview>.Value <> "" Then
-                                    tmpEpisode.overview = node.<overview>.Value.ToString
+                                    tmpEpisode.overview = node.<overview>.Value
                                 Else
                                     tmpEpisode.overview = ""
                                 End If
                             End If
                             If IsNothing(node.<guestStars>.Value) Then
                                 If node.<GuestStars>.Value <> "" Then
-                                    tmpEpisode.guestStars = node.<GuestStars>.Value.ToString
+                                    tmpEpisode.guestStars = node.<GuestStars>.Value
                                 Else
                                     tmpEpisode.guestStars = ""
                                 End If
                             Else
                                 If node.<guestStars>.Value <> "" Then
-                                    tmpEpisode.guestStars = node.<guestStars>.Value.ToString
+                                    tmpEpisode.guestStars = node.<guestStars>.Value
                                 Else
                                     tmpEpisode.guestStars = ""
                                 End If
                             End If
                             If IsNothing(node.<directors>.Value) Then
                                 If node.<Director>.Value <> "" Then
-                                    tmpEpisode.directors = node.<Director>.Value.ToString
+                                    tmpEpisode.directors = node.<Director>.Value
                                 Else
                                     tmpEpisode.directors = ""
                                 End If
                             Else
                                 If node.<directors>.Value <> "" Then
-                                    tmpEpisode.directors = node.<directors>.Value.ToString
+                                    tmpEpisode.directors = node.<directors>.Value
                                 Else
                                     tmpEpisode.directors = ""
                                 End If
                             End If
                             If IsNothing(node.<writers>.Value) Then
                                 If node.<Writer>.Value <> "" Then
-                                    tmpEpisode.writers = node.<Writer>.Value.ToString
+                                    tmpEpisode.writers = node.<Writer>.Value
                                 Else
                                     tmpEpisode.writers = ""
                                 End If
                             Else
                                 If node.<writers>.Value <> "" Then
-                                    tmpEpisode.writers = node.<writers>.Value.ToString
+                                    tmpEpisode.writers = node.<writers>.Value
                                 Else
                                     tmpEpisode.writers = ""
                                 End If
                             End If
                             If node.<filename>.Value <> "" Then
-                                tmpEpisode.filename = node.<filename>.Value.ToString
+                                tmpEpisode.filename = node.<filename>.Value
                             Else
                                 tmpEpisode.filename = ""
                             End If
                             If IsNothing(node.<imdbId>.Value) Then
                                 If node.<imdbId>.Value <> "" Then
-                                    tmpEpisode.imdbId = node.<imdbId>.Value.ToString
+                                    tmpEpisode.imdbId = node.<imdbId>.Value
                                 Else
                                     tmpEpisode.imdbId = ""
                                 End If
                             Else
                                 If node.<imdbId>.Value <> "" Then
-                                    tmpEpisode.imdbId = node.<imdbId>.Value.ToString
+                                    tmpEpisode.imdbId = node.<imdbId>.Value
                                 Else
                                     tmpEpisode.imdbId = ""
                                 End If
                             End If
                             If IsNothing(node.<siteRating>.Value) Then
                                 If node.<siteRating>.Value <> "" Then
-                                    tmpEpisode.siteRating = node.<siteRating>.Value.ToString
+                                    tmpEpisode.siteRating = node.<siteRating>.Value
                                 Else
                                     tmpEpisode.siteRating = ""
                                 End If
 
                             Else
                                 If node.<siteRating>.Value <> "" Then
-                                    tmpEpisode.siteRating = node.<siteRating>.Value.ToString
+                                    tmpEpisode.siteRating = node.<siteRating>.Value
                                 Else
                                     tmpEpisode.siteRating = ""
                                 End If
                             End If
                             If IsNothing(node.<siteRatingCount>.Value) Then
                                 If node.<siteRatingCount>.Value <> "" Then
-                                    tmpEpisode.siteRatingCount = node.<siteRatingCount>.Value.ToString
+                                    tmpEpisode.siteRatingCount = node.<siteRatingCount>.Value
                                 Else
                                     tmpEpisode.siteRatingCount = ""
                                 End If
                             Else
                                 If node.<siteRatingCount>.Value <> "" Then
-                                    tmpEpisode.siteRatingCount = node.<siteRatingCount>.Value.ToString
+                                    tmpEpisode.siteRatingCount = node.<siteRatingCount>.Value
                                 Else
                                     tmpEpisode.siteRatingCount = ""
                                 End If
                             End If
                             If node.<viewed>.Value <> "" Then
-                                tmpEpisode.viewed = node.<viewed>.Value.ToString
+                                tmpEpisode.viewed = node.<viewed>.Value
                             Else
                                 tmpEpisode.viewed = ""
                             End If
@@ -517,26 +517,26 @@ Module fileCommand
                             End If
                             If IsNothing(node.<comments>.Value) Then
                                 If node.<Comments>.Value <> "" Then
-                                    tmpEpisode.comments = node.<Comments>.Value.ToString
+                                    tmpEpisode.comments = node.<Comments>.Value
                                 Else
                                     tmpEpisode.comments = ""
                                 End If
                             Else
                                 If node.<comments>.Value <> "" Then
-                                    tmpEpisode.comments = node.<comments>.Value.ToString
+                                    tmpEpisode.comments = node.<comments>.Value
                                 Else
                                     tmpEpisode.comments = ""
                                 End If
                             End If
                             If IsNothing(node.<filePath>.Value) Then
                                 If node.<filePath>.Value <> "" Then
-                                    tmpEpisode.filePath = node.<filePath>.Value.ToString
+                                    tmpEpisode.filePath = node.<filePath>.Value
                                 Else
                                     tmpEpisode.filePath = ""
                                 End If
                             Else
                                 If node.<filePath>.Value <> "" Then
-                                    tmpEpisode.filePath = node.<filePath>.Value.ToString
+                                    tmpEpisode.filePath = node.<filePath>.Value
                                 Else
                                     tmpEpisode.filePath = ""
                                 End If
@@ -568,13 +568,13 @@ Module fileCommand
         ' The old file is deleted before writing, so a failure partway through the write leaves
         ' only a partial file or no file at all. CreateDirectory does nothing when the folder
         ' already exists, and creates it for a new serie.
-        If File.Exists(Application.StartupPath + "\data\series\" + serie.id.ToString + "\" + serie.id + ".xml") Then
-            My.Computer.FileSystem.DeleteFile(Application.StartupPath + "\data\series\" + serie.id.ToString + "\" + serie.id + ".xml")
+        If File.Exists(Application.StartupPath + "\data\series\" + serie.id + "\" + serie.id + ".xml") Then
+            My.Computer.FileSystem.DeleteFile(Application.StartupPath + "\data\series\" + serie.id + "\" + serie.id + ".xml")
         End If
         Dim settings As New XmlWriterSettings()
         settings.Indent = True
-        My.Computer.FileSystem.CreateDirectory(Application.StartupPath + "\data\series\" + serie.id.ToString)
-        Using writer As XmlWriter = XmlWriter.Create(Application.StartupPath + "\data\series\" + serie.id.ToString + "\" + serie.id + ".xml", settings)
+        My.Computer.FileSystem.CreateDirectory(Application.StartupPath + "\data\series\" + serie.id)
+        Using writer As XmlWriter = XmlWriter.Create(Application.StartupPath + "\data\series\" + serie.id + "\" + serie.id + ".xml", settings)
             writer.WriteStartDocument()
             ' The layout here (Data root, one Series element, then Actor and Episode elements,
             ' lowercase tag names) is what loadSeriesArray reads first. Renaming a tag here means

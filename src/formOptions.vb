@@ -15,7 +15,7 @@ Public Class formOptions
         cb_theme.Items.Clear()
         ' Length of the themes path prefix, so Substring keeps only the folder name:
         ' "<startup>\data\themes\dark" becomes "dark" (Mono gives "/dark", so the "/" is trimmed).
-        Dim startLenght As Byte = (Application.StartupPath + "\data\themes\").ToString.Length
+        Dim startLenght As Byte = (Application.StartupPath + "\data\themes\").Length
         Dim themeFolders As String() = System.IO.Directory.GetDirectories(Application.StartupPath + "\data\themes\")
         For Each theme As String In themeFolders
             cb_theme.Items.Add(theme.Substring(startLenght).TrimStart("/"c))
@@ -51,7 +51,7 @@ Public Class formOptions
         ckb_seeUpdatedSeries.ForeColor = flpFiltersTextColor
 
         'Read config value for settting the seeUpdatedSeries Checkbox
-        If readLineTextFile(fileConfig, 26).ToLower = "true".ToLower Then
+        If readLineTextFile(fileConfig, 26).ToLower = "true" Then
             ckb_seeUpdatedSeries.Checked = True
         Else
             ckb_seeUpdatedSeries.Checked = False

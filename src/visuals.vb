@@ -610,7 +610,7 @@ Module visuals
 
                     Else
                         .Text = "     " & fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 7)
-                        If currentSerie.status.ToLower = "ended".ToLower Then
+                        If currentSerie.status.ToLower = "ended" Then
                             .ForeColor = panel_serieLabelEndedNormalColor
                         End If
                     End If
@@ -621,7 +621,7 @@ Module visuals
                             .ForeColor = panel_serieLabelTodayNormalColor
                         End If
                     End If
-                    If currentSerie.status.ToLower = "ended".ToLower Then
+                    If currentSerie.status.ToLower = "ended" Then
                         .ForeColor = panel_serieLabelEndedNormalColor
                     End If
                     .Tag = currentSerie.id
@@ -652,15 +652,15 @@ Module visuals
                         If Serie.replaceDateString(nextEp.firstAired) = Serie.replaceDate(Now) Then
                             .ForeColor = panel_serieLabelTodayNormalColor
                         End If
-                        If currentSerie.status.ToLower = "Ended".ToLower Then
+                        If currentSerie.status.ToLower = "ended" Then
                             .ForeColor = panel_serieLabelEndedNormalColor
                         End If
                     Else
-                        If currentSerie.status.ToLower = "Ended".ToLower Then
+                        If currentSerie.status.ToLower = "ended" Then
                             .ForeColor = panel_serieLabelEndedNormalColor
                         End If
 
-                        .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 8) & ""
+                        .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 8)
 
                     End If
 
@@ -684,7 +684,7 @@ Module visuals
                         .Tag = currentSerie.id
                         ' Ended is tested first, with today only as ElseIf, which gives the same
                         ' precedence as the labels above.
-                        If currentSerie.status.ToLower = "Ended".ToLower Then
+                        If currentSerie.status.ToLower = "ended" Then
                             .ForeColor = panel_serieLabelEndedNormalColor
                         ElseIf Not IsNothing(nextEp) Then
                             If Serie.replaceDateString(nextEp.firstAired) = Serie.replaceDate(Now) Then
@@ -713,7 +713,7 @@ Module visuals
                     If Not IsNothing(currentSerie.airsTime) Then
                         .Text = currentSerie.airsTime
                         .Tag = currentSerie.id
-                        If currentSerie.status.ToLower = "Ended".ToLower Then
+                        If currentSerie.status.ToLower = "ended" Then
                             .ForeColor = panel_serieLabelEndedNormalColor
                         ElseIf Not IsNothing(nextEp) Then
                             If Serie.replaceDateString(nextEp.firstAired) = Serie.replaceDate(Now) Then
@@ -930,7 +930,7 @@ Module visuals
                                     .ForeColor = panel_serieLabelNormalColor
                                     ' Only "true", in any case, counts as viewed; an empty or
                                     ' other value shows unchecked.
-                                    If ep.viewed.ToLower = "true".ToLower Then
+                                    If ep.viewed.ToLower = "true" Then
                                         .Checked = True
                                         .CheckState = CheckState.Checked
                                     Else
@@ -1058,8 +1058,8 @@ Module visuals
             bWorker_drawSeriesList.RunWorkerAsync()
         End If
 
-        If sender.Name.ToString.Contains("bt_season") Then
-            selectedSeason = sender.Name.ToString.Replace("bt_season", "")
+        If sender.Name.Contains("bt_season") Then
+            selectedSeason = sender.Name.Replace("bt_season", "")
 
             formMain.panel_wait.Show()
             formMain.flp_showHide.Visible = False
@@ -1100,7 +1100,7 @@ Module visuals
 
                 formMain.rtb_serieDetails.Clear()
 
-                formMain.rtb_serieDetails.Text = fileCommand.readLineTextFile(langPath, 24) & ": " & currentSerie.seriesName & vbNewLine & fileCommand.readLineTextFile(langPath, 25) & ": " & currentSerie.status & vbNewLine & fileCommand.readLineTextFile(langPath, 26) & ": " & currentSerie.firstAired & vbNewLine & fileCommand.readLineTextFile(langPath, 27) & ": " & currentSerie.network & vbNewLine & fileCommand.readLineTextFile(langPath, 28) & ": " & currentSerie.runtime & vbNewLine & fileCommand.readLineTextFile(langPath, 29) & ": " & currentSerie.genre & vbNewLine & fileCommand.readLineTextFile(langPath, 30) & ": " & currentSerie.rating & vbNewLine & fileCommand.readLineTextFile(langPath, 31) & ": " & currentSerie.siteRating.ToString & "/" & currentSerie.siteRatingCount.ToString & vbNewLine & vbNewLine & fileCommand.readLineTextFile(langPath, 32) & ": " & currentSerie.overview
+                formMain.rtb_serieDetails.Text = fileCommand.readLineTextFile(langPath, 24) & ": " & currentSerie.seriesName & vbNewLine & fileCommand.readLineTextFile(langPath, 25) & ": " & currentSerie.status & vbNewLine & fileCommand.readLineTextFile(langPath, 26) & ": " & currentSerie.firstAired & vbNewLine & fileCommand.readLineTextFile(langPath, 27) & ": " & currentSerie.network & vbNewLine & fileCommand.readLineTextFile(langPath, 28) & ": " & currentSerie.runtime & vbNewLine & fileCommand.readLineTextFile(langPath, 29) & ": " & currentSerie.genre & vbNewLine & fileCommand.readLineTextFile(langPath, 30) & ": " & currentSerie.rating & vbNewLine & fileCommand.readLineTextFile(langPath, 31) & ": " & currentSerie.siteRating & "/" & currentSerie.siteRatingCount & vbNewLine & vbNewLine & fileCommand.readLineTextFile(langPath, 32) & ": " & currentSerie.overview
                 formMain.bt_link1.Text = "Link1:" & currentSerie.userLink1
                 formMain.bt_link2.Text = "Link2:" & currentSerie.userLink2
                 formMain.bt_editSeriePath.Text = fileCommand.readLineTextFile(langPath, 21)
@@ -1133,7 +1133,7 @@ Module visuals
         End If
 
 
-        If sender.name.ToString = "bt_upEp" And sender.tag <> "" Then
+        If sender.name = "bt_upEp" And sender.tag <> "" Then
             upEp(getSerie(sender.tag))
         End If
     End Sub
@@ -1146,8 +1146,8 @@ Module visuals
     Sub upEp(serie As Serie)
 
         For Each ep As Episode In serie.episodes
-            If ep.viewed.ToLower = "false".ToLower Then
-                ep.viewed = "true".ToLower
+            If ep.viewed.ToLower = "false" Then
+                ep.viewed = "true"
                 Exit For
             End If
         Next
@@ -1161,7 +1161,7 @@ Module visuals
         ' The header bar and any control without a tag are ignored. The checkbox, the labels and
         ' the row panel all carry the episode number in Tag, so a click on any of them selects the
         ' row.
-        If sender.name.ToString <> "flp_episodesBar" And sender.tag <> "" Then
+        If sender.name <> "flp_episodesBar" And sender.tag <> "" Then
 
             selectedEpisode = sender.tag
 
@@ -1180,9 +1180,9 @@ Module visuals
                             If ep.filename <> "" Then
                                 Try
                                     ' filename is appended to the banner host as a relative path.
-                                    formMain.pb_episodeBanner.ImageLocation = apiCommand.bannerUrl & ep.filename.ToString
+                                    formMain.pb_episodeBanner.ImageLocation = apiCommand.bannerUrl & ep.filename
                                 Catch ex As Exception
-                                    showError("0", "Couldn't load image: " & ep.filename.ToString)
+                                    showError("0", "Couldn't load image: " & ep.filename)
                                 End Try
                             Else
                                 formMain.pb_episodeBanner.ImageLocation = Nothing
@@ -1190,7 +1190,7 @@ Module visuals
                             End If
 
                             formMain.rtb_episodeDetails.Clear()
-                            formMain.rtb_episodeDetails.Text = fileCommand.readLineTextFile(langPath, 32) & ": " & ep.overview & vbNewLine & vbNewLine & fileCommand.readLineTextFile(langPath, 34) & ": " & ep.guestStars & vbNewLine & fileCommand.readLineTextFile(langPath, 35) & ": " & ep.directors & vbNewLine & fileCommand.readLineTextFile(langPath, 36) & ": " & ep.writers & vbNewLine & fileCommand.readLineTextFile(langPath, 31) & ": " & ep.siteRating.ToString & "/" & ep.siteRatingCount.ToString
+                            formMain.rtb_episodeDetails.Text = fileCommand.readLineTextFile(langPath, 32) & ": " & ep.overview & vbNewLine & vbNewLine & fileCommand.readLineTextFile(langPath, 34) & ": " & ep.guestStars & vbNewLine & fileCommand.readLineTextFile(langPath, 35) & ": " & ep.directors & vbNewLine & fileCommand.readLineTextFile(langPath, 36) & ": " & ep.writers & vbNewLine & fileCommand.readLineTextFile(langPath, 31) & ": " & ep.siteRating & "/" & ep.siteRatingCount
                             formMain.bt_link1.Text = "Link1:" & currentSerie.userLink1
                             formMain.bt_link2.Text = "Link2:" & currentSerie.userLink2
                             formMain.bt_editEpisodePath.Text = fileCommand.readLineTextFile(langPath, 37)
@@ -1207,7 +1207,7 @@ Module visuals
             Next
             ' A CheckBox raises Click after it has toggled its state, so CheckState here is the
             ' state the user has just set.
-            If sender.name.ToString = "cb_viewed" Then
+            If sender.name = "cb_viewed" Then
                 If sender.checkstate.ToString = "Checked" Then
                     markSeenEp(selectedSerieId, selectedSeason, selectedEpisode)
                 Else
