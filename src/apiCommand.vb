@@ -724,7 +724,7 @@ Public Module apiCommand
     End Sub
 
     Private Sub bWorker_updateDatabaseProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_updateDatabase.ProgressChanged
-        formMain.lbl_wait.Text = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 17) & " " & e.ProgressPercentage.ToString & "%"
+        formMain.lbl_wait.Text = readLineTextFile(langPath, 17) & " " & e.ProgressPercentage.ToString & "%"
 
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
@@ -865,7 +865,7 @@ Public Module apiCommand
     End Sub
 
     Private Sub bWorker_addSerieProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_addSerie.ProgressChanged
-        formMain.lbl_wait.Text = readLineTextFile(Application.StartupPath & "\data\lang\" & readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 40) & " " & e.ProgressPercentage.ToString & "%"
+        formMain.lbl_wait.Text = readLineTextFile(langPath, 40) & " " & e.ProgressPercentage.ToString & "%"
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
     End Sub

@@ -52,7 +52,7 @@ Module visuals
         theme = fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 7)
         themeError = False
         fileConfig = Application.StartupPath & "\data\SO2017.cfg"
-        langPath = Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt"
+        langPath = Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(fileConfig, 1) & ".txt"
         themePath = Application.StartupPath & "\data\themes\" & theme & "\"
         expanded = fileCommand.readLineTextFile(fileConfig, 25)
 
@@ -106,14 +106,14 @@ Module visuals
                     ct.ResetText()
                     ct.BackColor = tab_button_NormalColor
                     ct.ForeColor = tab_button_textColor
-                    If ct.Name = "bt_editLink1" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 19) & vbNewLine & " 1"
-                    If ct.Name = "bt_editLink2" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 19) & " 2"
-                    If ct.Name = "bt_link1" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 20) & " 1:"
-                    If ct.Name = "bt_link2" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 20) & " 2:"
-                    If ct.Name = "bt_editSeriePath" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 21)
-                    If ct.Name = "bt_openSeriePath" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 22)
+                    If ct.Name = "bt_editLink1" Then ct.Text = fileCommand.readLineTextFile(langPath, 19) & vbNewLine & " 1"
+                    If ct.Name = "bt_editLink2" Then ct.Text = fileCommand.readLineTextFile(langPath, 19) & " 2"
+                    If ct.Name = "bt_link1" Then ct.Text = fileCommand.readLineTextFile(langPath, 20) & " 1:"
+                    If ct.Name = "bt_link2" Then ct.Text = fileCommand.readLineTextFile(langPath, 20) & " 2:"
+                    If ct.Name = "bt_editSeriePath" Then ct.Text = fileCommand.readLineTextFile(langPath, 21)
+                    If ct.Name = "bt_openSeriePath" Then ct.Text = fileCommand.readLineTextFile(langPath, 22)
                     If ct.Name = "bt_serieImdb" Then ct.Text = "IMDB Link:"
-                    If ct.Name = "bt_serieSubtitle" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 23)
+                    If ct.Name = "bt_serieSubtitle" Then ct.Text = fileCommand.readLineTextFile(langPath, 23)
                 End If
             Next
             For Each ct As Control In .tab_episodes.Controls
@@ -136,8 +136,8 @@ Module visuals
                     ct.BackColor = tab_button_NormalColor
                     ct.ForeColor = tab_button_textColor
                     If ct.Name = "bt_episodeImdb" Then ct.Text = "IMDB: "
-                    If ct.Name = "bt_editEpisodePath" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 37)
-                    If ct.Name = "bt_openEpisodePath" Then ct.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 38)
+                    If ct.Name = "bt_editEpisodePath" Then ct.Text = fileCommand.readLineTextFile(langPath, 37)
+                    If ct.Name = "bt_openEpisodePath" Then ct.Text = fileCommand.readLineTextFile(langPath, 38)
                 End If
             Next
         End With
@@ -438,7 +438,7 @@ Module visuals
             .IconVisible = False
             With bt_goBack
                 .Iconimage.Dispose()
-                .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 12)
+                .Text = fileCommand.readLineTextFile(langPath, 12)
                 .TextAlign = ContentAlignment.MiddleLeft
                 .Normalcolor = flpFiltersNormalColor
                 .Activecolor = flpFiltersActiveColor
@@ -544,9 +544,6 @@ Module visuals
             End Select
         Next
 
-
-        Dim currentLang As String = Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt"
-
         ' List.Sort() with no comparer uses Serie's own IComparable implementation and throws
         ' InvalidOperationException if there is none.
         sortedList.Sort()
@@ -605,11 +602,11 @@ Module visuals
                         ' episode "7" reads S03E07. A season of 0 or below leaves the text empty.
                         ' CDbl throws on a non-numeric season; an episode without a number reads E0.
                         If CDbl(toSee.airedSeason) > 0 Then
-                            .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 6) & ":" & IIf(CDbl(toSee.airedSeason) < 10, " S0", " S") & toSee.airedSeason & IIf(Val(toSee.airedEpisodeNumber) < 10, "E0", "E") & toSee.airedEpisodeNumber & "  " & toSee.firstAired
+                            .Text = fileCommand.readLineTextFile(langPath, 6) & ":" & IIf(CDbl(toSee.airedSeason) < 10, " S0", " S") & toSee.airedSeason & IIf(Val(toSee.airedEpisodeNumber) < 10, "E0", "E") & toSee.airedEpisodeNumber & "  " & toSee.firstAired
                         End If
 
                     Else
-                        .Text = "     " & fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 7)
+                        .Text = "     " & fileCommand.readLineTextFile(langPath, 7)
                         If currentSerie.status.ToLower = "ended" Then
                             .ForeColor = panel_serieLabelEndedNormalColor
                         End If
@@ -644,9 +641,9 @@ Module visuals
                         ' And does not short-circuit, so CDbl(nextEp.airedSeason) is evaluated
                         ' even when the episode number is empty.
                         If nextEp.airedEpisodeNumber <> "" And CDbl(nextEp.airedSeason) > 0 Then
-                            .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 9) & ":" & IIf(CDbl(nextEp.airedSeason) < 10, "S0", "S") & nextEp.airedSeason & IIf(CDbl(nextEp.airedEpisodeNumber) < 10, "E0", "E") & nextEp.airedEpisodeNumber & "  " & nextEp.firstAired
+                            .Text = fileCommand.readLineTextFile(langPath, 9) & ":" & IIf(CDbl(nextEp.airedSeason) < 10, "S0", "S") & nextEp.airedSeason & IIf(CDbl(nextEp.airedEpisodeNumber) < 10, "E0", "E") & nextEp.airedEpisodeNumber & "  " & nextEp.firstAired
                         Else
-                            .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 8)
+                            .Text = fileCommand.readLineTextFile(langPath, 8)
                         End If
                         .Tag = currentSerie.id
                         If Serie.replaceDateString(nextEp.firstAired) = Serie.replaceDate(Now) Then
@@ -660,7 +657,7 @@ Module visuals
                             .ForeColor = panel_serieLabelEndedNormalColor
                         End If
 
-                        .Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 8)
+                        .Text = fileCommand.readLineTextFile(langPath, 8)
 
                     End If
 
@@ -741,7 +738,7 @@ Module visuals
                     .OnHovercolor = panel_serieBtOnHoverColor
                     .OnHoverTextColor = panel_serieBtOnHoverTextColor
                     .Textcolor = panel_serieLabelNormalColor
-                    .Text = fileCommand.readLineTextFile(currentLang, 11)
+                    .Text = fileCommand.readLineTextFile(langPath, 11)
                     .Iconimage = Nothing
                     .IconVisible = False
                     .IconZoom = 0
@@ -761,7 +758,7 @@ Module visuals
                     .OnHovercolor = panel_serieBtOnHoverColor
                     .OnHoverTextColor = panel_serieBtOnHoverTextColor
                     .Textcolor = panel_serieLabelNormalColor
-                    .Text = fileCommand.readLineTextFile(currentLang, 10)
+                    .Text = fileCommand.readLineTextFile(langPath, 10)
                     .Iconimage = Nothing
                     .IconVisible = False
                     .IconZoom = 0
@@ -784,7 +781,7 @@ Module visuals
         Next
     End Sub
     Private Sub bWorker_drawSeriesListProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_drawSeriesList.ProgressChanged
-        formMain.lbl_wait.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 16) & " " & e.ProgressPercentage.ToString() & "%"
+        formMain.lbl_wait.Text = fileCommand.readLineTextFile(langPath, 16) & " " & e.ProgressPercentage.ToString() & "%"
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
     End Sub
@@ -1009,7 +1006,7 @@ Module visuals
 
     End Sub
     Private Sub bWorker_drawEpisodesListProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bWorker_drawEpisodesList.ProgressChanged
-        formMain.lbl_wait.Text = fileCommand.readLineTextFile(Application.StartupPath & "\data\lang\" & fileCommand.readLineTextFile(Application.StartupPath & "\data\SO2017.cfg", 1) & ".txt", 18) & " " & e.ProgressPercentage.ToString() & "%"
+        formMain.lbl_wait.Text = fileCommand.readLineTextFile(langPath, 18) & " " & e.ProgressPercentage.ToString() & "%"
         formMain.prg_wait.Refresh()
         formMain.prg_wait.Value = e.ProgressPercentage
     End Sub
