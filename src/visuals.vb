@@ -303,8 +303,6 @@ Module visuals
                 .IconZoom = 0
             End Try
         End With
-        If themeError = True Then
-        End If
     End Sub
 
     Sub drawFiltersPanel()
@@ -390,10 +388,6 @@ Module visuals
             rtb.Width = 115
             rtb.Height = 44
             If Not .Controls.ContainsKey("rtb_filter") Then .Controls.Add(rtb)
-
-            If themeError = True Then
-
-            End If
         End With
 
         ' Height works as the show/hide switch for these strips: 30 shows the filter bar, and
@@ -436,17 +430,15 @@ Module visuals
             .Height = 25
             .IconZoom = 0
             .IconVisible = False
-            With bt_goBack
-                .Iconimage.Dispose()
-                .Text = fileCommand.readLineTextFile(langPath, 12)
-                .TextAlign = ContentAlignment.MiddleLeft
-                .Normalcolor = flpFiltersNormalColor
-                .Activecolor = flpFiltersActiveColor
-                .OnHovercolor = flpFiltersOnHoverColor
-                .OnHoverTextColor = flpFiltersOnHoverTextColor
-                .Textcolor = flpFiltersTextColor
-                .Refresh()
-            End With
+            .Iconimage.Dispose()
+            .Text = fileCommand.readLineTextFile(langPath, 12)
+            .TextAlign = ContentAlignment.MiddleLeft
+            .Normalcolor = flpFiltersNormalColor
+            .Activecolor = flpFiltersActiveColor
+            .OnHovercolor = flpFiltersOnHoverColor
+            .OnHoverTextColor = flpFiltersOnHoverTextColor
+            .Textcolor = flpFiltersTextColor
+            .Refresh()
             AddHandler .Click, AddressOf bt_season_Click
             formMain.flp_seasons.Controls.Add(bt_goBack)
         End With
@@ -474,16 +466,14 @@ Module visuals
                     .Height = 25
                     .IconZoom = 0
                     .IconVisible = False
-                    With bt_season
-                        .Iconimage.Dispose()
-                        .Text = currentSeason
-                        .TextAlign = ContentAlignment.MiddleLeft
-                        .Normalcolor = flpFiltersNormalColor
-                        .Activecolor = flpFiltersActiveColor
-                        .OnHovercolor = flpFiltersOnHoverColor
-                        .OnHoverTextColor = flpFiltersOnHoverTextColor
-                        .Textcolor = flpFiltersTextColor
-                    End With
+                    .Iconimage.Dispose()
+                    .Text = currentSeason
+                    .TextAlign = ContentAlignment.MiddleLeft
+                    .Normalcolor = flpFiltersNormalColor
+                    .Activecolor = flpFiltersActiveColor
+                    .OnHovercolor = flpFiltersOnHoverColor
+                    .OnHoverTextColor = flpFiltersOnHoverTextColor
+                    .Textcolor = flpFiltersTextColor
                     formMain.flp_seasons.Controls.Add(bt_season)
                     AddHandler .Click, AddressOf bt_season_Click
 
