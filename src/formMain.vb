@@ -57,12 +57,12 @@ Public Class formMain
     End Sub
 
     Private Sub filterButtons_Click(sender As Object, e As EventArgs) Handles bt_allSeries.Click, bt_archive.Click, bt_toSee.Click
-        sortType = If(sender Is bt_allSeries, "all", If(sender Is bt_archive, "archive", "toSee"))
+        filterType = If(sender Is bt_allSeries, "all", If(sender Is bt_archive, "archive", "toSee"))
         redrawSeriesList()
     End Sub
 
     Private Sub bt_filter_Click(sender As Object, e As EventArgs) Handles bt_filter.Click
-        sortText = flp_filters.Controls("rtb_filter").Text
+        filterText = flp_filters.Controls("rtb_filter").Text
         redrawSeriesList()
     End Sub
 

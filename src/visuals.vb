@@ -12,11 +12,11 @@ Module visuals
     ''' <summary>
     ''' Holds "all", "archive" or "toSee"; the series worker lists nothing for any other value.
     ''' </summary>
-    Public Property sortType As String
+    Public Property filterType As String
     ''' <summary>
     ''' A case-insensitive substring the series name must contain; empty matches every series.
     ''' </summary>
-    Public Property sortText As String
+    Public Property filterText As String
     Public Property theme As String
     Public Property themeError As Boolean
     Public Property fileConfig As String
@@ -66,8 +66,8 @@ Module visuals
             formMain.flp_rightSide.Visible = False
             formMain.Width = 574
         End If
-        sortText = ""
-        sortType = "all"
+        filterText = ""
+        filterType = "all"
         leftSideNormalColor = Color.FromArgb(CInt(fileCommand.readLineTextFile(fileConfig, 21)))
         formMain.flp_leftSide.BackColor = leftSideNormalColor
         formMain.flp_showHide.BackColor = leftSideNormalColor
@@ -510,23 +510,23 @@ Module visuals
 
         ' "all" keeps non-archived series, "archive" keeps archived ones, and "toSee" keeps
         ' non-archived series whose episode to see has a first-aired date. All three also require
-        ' the name to contain sortText, ignoring case; an empty sortText matches every name. Any
-        ' other sortType lists nothing. An arquived value other than "true" or "false" (in any
+        ' the name to contain filterText, ignoring case; an empty filterText matches every name. Any
+        ' other filterType lists nothing. An arquived value other than "true" or "false" (in any
         ' case) appears in neither "all" nor "archive".
         For Each currentSerie As Serie In fileCommand.seriesList
-            Select Case sortType
+            Select Case filterType
                 Case "all"
-                    If currentSerie.arquived.ToLower = "false" And currentSerie.seriesName.ToLower.Contains(sortText.ToLower) Then
+                    If currentSerie.arquived.ToLower = "false" And currentSerie.seriesName.ToLower.Contains(filterText.ToLower) Then
                         sortedList.Add(currentSerie)
                     End If
                 Case "archive"
-                    If currentSerie.arquived.ToLower = "true" And currentSerie.seriesName.ToLower.Contains(sortText.ToLower) Then
+                    If currentSerie.arquived.ToLower = "true" And currentSerie.seriesName.ToLower.Contains(filterText.ToLower) Then
                         sortedList.Add(currentSerie)
                     End If
                 Case "toSee"
                     Dim toSee As Episode = currentSerie.toSee(currentSerie)
                     If Not IsNothing(toSee) Then
-                        If toSee.firstAired <> "" And currentSerie.arquived.ToLower = "false" And currentSerie.seriesName.ToLower.Contains(sortText.ToLower) Then
+                        If toSee.firstAired <> "" And currentSerie.arquived.ToLower = "false" And currentSerie.seriesName.ToLower.Contains(filterText.ToLower) Then
 
                             sortedList.Add(currentSerie)
                         End If
